@@ -1,0 +1,151 @@
+Option Strict On
+Imports System.Drawing.Printing
+Imports System.Data.SqlClient
+
+''' <summary>
+''' Prints one string across pages under a header line. TextCharPos is where the next page resumes;
+''' after a page it is 0 only once all the text is printed.
+''' </summary>
+Public Class SingleTextPrintDocument
+  Inherits PrintDocument
+
+  Public ProjectName As String
+  Public Title As String
+  Public TextToPrint As String
+
+  Private TextCharPos As Integer
+  Private PrintPageNo As Integer
+  Private TextStartYpos As Single
+  Dim datenow As DateTime = Now
+
+  Public Sub New(ByVal pname As String, ByVal title As String, ByVal t As String)
+    ProjectName = pname
+    Me.Title = title
+    Me.TextToPrint = t
+
+    Me.PrinterSettings.MinimumPage = 1
+    Me.PrinterSettings.MaximumPage = 200
+  End Sub
+
+  Protected Overrides Sub OnBeginPrint(ByVal e As PrintEventArgs)
+    PrintPageNo = 0
+    TextCharPos = 0
+  End Sub
+
+  Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
+    Dim g As Graphics = e.Graphics
+
+    Dim PrintLinesPerPage As Integer = 0
+    Dim PrintLineNo As Integer = 0
+    Dim HeaderWidth As Single
+
+    Dim TopYpos As Single
+    Dim TextYpos As Single = 0.0!
+    Dim PrintRectangle As RectangleF
+    Dim sizeRect As SizeF
+
+    Dim font As Font
+
+    Dim StrCharsFitted As Integer
+    Dim Centerfile As String
+    Dim strCharsDrawn As Integer
+
+    HeaderWidth = e.MarginBounds.Left
+    TopYpos = e.MarginBounds.Top
+
+    font = New Font("Arial", 10, GraphicsUnit.Point)
+
+    Dim SingleUseBrush As New SolidBrush(Color.Black)
+    Dim boldfont1 As New Font("Arial", 12, System.Drawing.FontStyle.Bold, GraphicsUnit.Point)
+
+    Dim format1 As New System.Drawing.StringFormat
+
+    PrintLineNo = 0
+    PrintPageNo += 1
+    TextYpos = TopYpos
+
+    Dim HeadingFont As New System.Drawing.Font(font, System.Drawing.FontStyle.Italic)
+    Dim AlignRightFormat As New StringFormat
+    AlignRightFormat.Alignment = StringAlignment.Far
+    g.DrawString(Topline, HeadingFont, SingleUseBrush, e.MarginBounds.Right, TextYpos, AlignRightFormat)
+
+    ' Text starts three header-font lines below the top margin.
+    TextStartYpos = TopYpos + 3 * HeadingFont.GetHeight(g)
+
+    ' The title appears on the first page only and takes three title-font lines.
+    If PrintPageNo = 1 Then
+      TextYpos = TextStartYpos
+      g.DrawString(Title, boldfont1, SingleUseBrush, HeaderWidth, TextYpos)
+
+      TextStartYpos += 3 * boldfont1.GetHeight(g)
+
+    End If
+
+    ' The count is floored, so a partial line is never started.
+    PrintLinesPerPage = CInt(Math.Floor((e.MarginBounds.Height - (TextStartYpos - TopYpos)) / font.GetHeight(g)))
+
+    PrintRectangle = New RectangleF(HeaderWidth, TextStartYpos, e.MarginBounds.Width, e.MarginBounds.Height - (TextStartYpos - TopYpos))
+
+
+    ' An empty string gives one page with just the header and title, since zero characters fit and
+    ' nothing remains.
+    Centerfile = Me.TextToPrint.Substring(TextCharPos, Me.TextToPrint.Length - TextCharPos)
+
+    TextYpos = TextStartYpos + PrintLineNo * font.GetHeight(g)
+    sizeRect = New SizeF(e.MarginBounds.Width, (PrintLinesPerPage - PrintLineNo) * font.GetHeight(g))
+
+    PrintRectangle.Height = (PrintLinesPerPage - PrintLineNo) * font.GetHeight(g)
+    Dim myLocation As PointF = New PointF(HeaderWidth, TextYpos)
+    PrintRectangle.Location = myLocation
+
+    g.MeasureString(Centerfile, font, sizeRect, format1, StrCharsFitted, strCharsDrawn)
+
+    If StrCharsFitted < Centerfile.Length Then
+      ' A cut between two letters moves back to just after the last space, so a word is split only
+      ' when no space precedes the cut.
+      If Char.IsLetter(Centerfile, StrCharsFitted - 1) AndAlso Char.IsLetter(Centerfile, StrCharsFitted) Then
+        For backup As Integer = StrCharsFitted - 1 To 0 Step -1
+          If Centerfile.Substring(backup, 1) = Chr(32) Then
+            StrCharsFitted = backup + 1
+            Exit For
+          End If
+        Next
+      End If
+
+      TextCharPos += StrCharsFitted
+      Centerfile = Centerfile.Substring(0, StrCharsFitted)
+    Else
+      ' Zero marks the text as finished.
+      TextCharPos = 0
+    End If
+    PrintLineNo += strCharsDrawn + 1
+
+
+    e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle)
+
+
+    ' Text remains. With a page range, printing stops after ToPage; otherwise another page
+    ' follows.
+    If TextCharPos > 0 Then
+
+      If Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages Then
+        e.HasMorePages = PrintPageNo < Me.PrinterSettings.ToPage
+      Else
+        e.HasMorePages = True
+      End If
+
+      SingleUseBrush.Dispose()
+      Return
+    End If
+    e.HasMorePages = False
+    SingleUseBrush.Dispose()
+
+  End Sub
+  ''' <summary>
+  ''' datenow is fixed at construction, so all pages share one date. The number is the page being
+  ''' printed.
+  ''' </summary>
+  Private Function Topline() As String
+    Return "Project: " & ProjectName & "  --  " & datenow.ToLongDateString & "  --  " & CStr(PrintPageNo)
+  End Function
+End Class

@@ -22,8 +22,8 @@ Public Class PrintDocumentDialog
 
   ReadOnly Property LineSpacing() As Single
     Get
-      ' The items are LineSpacing objects, so the selected item casts back to read Value.
-      Return CType(LineSpacingComboBox.SelectedItem, LineSpacing).Value
+      ' The items are LineSpacing objects, so the selected item casts back to read Spacing.
+      Return CType(LineSpacingComboBox.SelectedItem, LineSpacing).Spacing
     End Get
   End Property
 

@@ -1,0 +1,48 @@
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartWithNoProjectIsReadyAndDisablesProjectCommands()
+        Using Main As New MainForm
+            Main.Show()
+            Application.DoEvents()
+            Assert.Equal("Ready to Open project or create New project.", Main.ToolStripStatusLabel1.Text)
+            Assert.False(Main.ImportTextfileToolStripMenuItem.Enabled)
+            Assert.False(Main.CopyProjectBackupToolStripMenuItem.Enabled)
+            Assert.False(Main.CodeListToolStripMenuItem.Enabled)
+            Assert.False(Main.ManageCategoriesToolStripMenuItem.Enabled)
+            Assert.True(Main.NewProjectToolStripMenuItem.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsProductAndTextWithPlaceholdersReplaced()
+        Using Main As New MainForm
+            Main.Show()
+            Dim Shown As String = Nothing
+            Modal.Answer(Function(f) TypeOf f Is AboutBox, Sub(f)
+                                                                Shown = Modal.AllText(f)
+                                                                f.Close()
+                                                            End Sub)
+            Main.AboutOpenCodeToolStripMenuItem.PerformClick()
+            Assert.Contains("About OpenCode", Shown)
+            Assert.Contains("freeware", Shown)
+            Assert.DoesNotContain("%product%", Shown)
+            Assert.DoesNotContain("%copyright%", Shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CategoryNotOKRefusesEmptyTooLongAndComma()
+        Dim ErrMsg As String = "unchanged"
+        Assert.False(Category.CategoryNotOK("Feelings", ErrMsg))
+        Assert.Equal("unchanged", ErrMsg)
+        Assert.True(Category.CategoryNotOK("   ", ErrMsg))
+        Assert.Equal("The category is empty.", ErrMsg)
+        Assert.True(Category.CategoryNotOK(New String("x"c, 51), ErrMsg))
+        Assert.Equal("The category is too long (51), maximum length is 50.", ErrMsg)
+        Assert.False(Category.CategoryNotOK(New String("x"c, 50), ErrMsg))
+        Assert.True(Category.CategoryNotOK("a,b", ErrMsg))
+        Assert.Equal("A category can not contain comma.", ErrMsg)
+    End Sub
+
+End Class

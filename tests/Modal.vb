@@ -35,10 +35,44 @@ Public Class Modal
     ''' <summary>All the text a window shows, its labels and boxes included.</summary>
     Public Shared Function AllText(ByVal Parent As Control) As String
         Dim Text As String = Parent.Text
+        ' Mono's message box draws its message itself.
+        Dim Message As Reflection.FieldInfo = Parent.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If Message IsNot Nothing Then Text &= vbLf & CStr(Message.GetValue(Parent))
         For Each Child As Control In Parent.Controls
             Text &= vbLf & AllText(Child)
         Next
         Return Text
     End Function
+
+End Class
+
+''' <summary>Projects for the tests: made from the template, in a folder of their own.</summary>
+Public Class Projects
+
+    Public Shared Function Folder() As String
+        Dim Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "OpenCodeTests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path)
+        Return Path
+    End Function
+
+    Public Shared Function NewProject() As String
+        Dim Path As String = IO.Path.Combine(Folder(), "Project.opc")
+        File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OpenCode.tpl"), Path)
+        Return Path
+    End Function
+
+    ''' <summary>Calls one of the main window's own methods, as its menu handlers do.</summary>
+    Public Shared Function Run(ByVal Target As Object, ByVal Method As String, ByVal ParamArray Args As Object()) As Object
+        Return Target.GetType().GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(Target, Args)
+    End Function
+
+    ''' <summary>Answers the next file dialog with this path.</summary>
+    Public Shared Sub AnswerFileDialog(ByVal Path As String, ByVal ButtonText As String)
+        Modal.Answer(Function(f) Modal.FindButton(f, ButtonText) IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox).Any(),
+                     Sub(f)
+                         f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+                         Modal.FindButton(f, ButtonText).PerformClick()
+                     End Sub)
+    End Sub
 
 End Class

@@ -616,7 +616,7 @@ Partial Public Class MainForm
             ' Open helper windows are reset to the project, so they drop data from the deleted
             ' document.
             If Not Me.ManageCategoriesForm Is Nothing Then
-                Me.ManageCategoriesForm.SetProject(ProjectPath)
+                Me.ManageCategoriesForm.SetProject(CurrentProject.ProjectPath)
             End If
             If Not CodeListForm Is Nothing Then
                 CodeListForm.InitProject(CurrentProject.ProjectPath)

@@ -66,6 +66,41 @@ Public Class Projects
         Return Target.GetType().GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(Target, Args)
     End Function
 
+    ''' <summary>One of the main window's own fields.</summary>
+    Public Shared Function Field(ByVal Target As Object, ByVal Name As String) As Object
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ' A WithEvents field is kept under its name with "_" before it.
+        Return If(Target.GetType().GetField(Name, Flags), Target.GetType().GetField("_" & Name, Flags)).GetValue(Target)
+    End Function
+
+    ''' <summary>A project with the document "Interview" of three lines, shown in a main window.</summary>
+    Public Shared Function Opened(ByRef Path As String) As MainForm
+        Path = NewProject()
+        DB.NewDocument(Path, "Interview", "interview.txt", "")
+        Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
+        DB.NewDocumentLine(Path, Id, 1, "I like the garden.")
+        DB.NewDocumentLine(Path, Id, 2, "")
+        DB.NewDocumentLine(Path, Id, 3, "The house is cold in the garden.")
+        Dim Main As New MainForm
+        Main.Show()
+        Run(Main, "OpenProject", Path)
+        Main.DocumentToolStripComboBox.ComboBox.SelectedIndex = 1
+        Return Main
+    End Function
+
+    Public Shared Function Grid(ByVal Main As MainForm) As DataGridView
+        Return CType(Field(Main, "DocumentDGV"), DataGridView)
+    End Function
+
+    ''' <summary>Selects these grid rows as a user would.</summary>
+    Public Shared Sub SelectRows(ByVal Main As MainForm, ByVal ParamArray Rows As Integer())
+        Grid(Main).ClearSelection()
+        For Each Row As Integer In Rows
+            Grid(Main).Rows(Row).Selected = True
+        Next
+        Application.DoEvents()
+    End Sub
+
     ''' <summary>Answers the next file dialog with this path.</summary>
     Public Shared Sub AnswerFileDialog(ByVal Path As String, ByVal ButtonText As String)
         Modal.Answer(Function(f) Modal.FindButton(f, ButtonText) IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox).Any(),

@@ -1,0 +1,183 @@
+Public Class DocumentTests
+
+    Private Shared Function Refusal(ByVal Dialog As Form, ByVal Box As String, ByVal Text As String) As String
+        Dialog.Controls.Find(Box, True)(0).Text = Text
+        Dialog.ValidateChildren()
+        Return CType(Dialog.Controls("ErrorMessageLabel"), Label).Text
+    End Function
+
+    <Fact>
+    Public Sub ImportSplitsLongLinesKeepsBlankOnesAndShowsTheDocument()
+        Dim Path As String = Projects.NewProject()
+        Dim TextFile As String = IO.Path.Combine(Projects.Folder(), "Talk.txt")
+        File.WriteAllLines(TextFile, {"  First line  ", "", New String("a"c, 30) & " " & New String("b"c, 40)})
+        Using Main As New MainForm
+            Main.Show()
+            Projects.Run(Main, "OpenProject", Path)
+            Projects.AnswerFileDialog(TextFile, "Open")
+            Modal.Answer(Function(f) TypeOf f Is NewDocumentForm, Sub(f)
+                                                                       CType(f, NewDocumentForm).DescriptionTextBox.Text = "A talk"
+                                                                       CType(f, NewDocumentForm).OKButton.PerformClick()
+                                                                   End Sub)
+            Main.ImportTextfileToolStripMenuItem.PerformClick()
+            Dim Lines As DataGridView = Projects.Grid(Main)
+            Assert.Equal(4, Lines.Rows.Count)
+            Assert.Equal("First line", Lines.Rows(0).Cells(2).Value)
+            Assert.Equal("", Lines.Rows(1).Cells(2).Value)
+            Assert.Equal(New String("a"c, 30), Lines.Rows(2).Cells(2).Value)
+            Assert.Equal(New String("b"c, 40), Lines.Rows(3).Cells(2).Value)
+            Assert.Equal("Document: Talk", Main.DocumentTitleLabel.Text)
+            Assert.Contains("Talk", Main.DocumentToolStripComboBox.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            Assert.Equal("A talk", DB.GetDocumentDescrption(Path, DB.GetDocumentIdByName(Path, "Talk")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SplitLineBreaksAfterSpacePeriodCommaOrSemicolonElseCutsHard()
+        Dim Line As String = "the cat sat"
+        Assert.Equal("the cat", DB.splitLine(Line, 8))
+        Assert.Equal("sat", Line)
+        Line = "one;two,three"
+        Assert.Equal("one;two,", DB.splitLine(Line, 9))
+        Line = "abcdefghij"
+        Assert.Equal("abcd", DB.splitLine(Line, 4))
+        Assert.Equal("efghij", Line)
+    End Sub
+
+    <Fact>
+    Public Sub NewDocumentFormRefusesEmptyTooLongAndExistingNames()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path), Dialog As New NewDocumentForm(Path)
+            Dialog.Show()
+            Assert.Equal("You must provide a name for the new document.", Refusal(Dialog, "DocumentNameTextBox", ""))
+            Assert.Equal("The name is to long (51) maximum length is 50.", Refusal(Dialog, "DocumentNameTextBox", New String("x"c, 51)))
+            Assert.Equal("The document name already exists.", Refusal(Dialog, "DocumentNameTextBox", "interview"))
+            Assert.Equal("", Refusal(Dialog, "DocumentNameTextBox", "Other"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingADocumentShowsItsLinesWithMemosCodesAndCategories()
+        Dim Path As String = Projects.NewProject()
+        DB.NewDocument(Path, "Interview", "interview.txt", "")
+        Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
+        DB.NewDocumentLine(Path, Id, 1, "I like the garden.")
+        Dim Line As Integer = DB.GetDocLineIdByDocIdAndLineNo(Path, Id, 1)
+        DB.NewCode(Path, "Nature")
+        DB.AddcodeToDocLine(Path, Line, DB.GetCodeIdByName(Path, "Nature"))
+        DB.NewCategory(Path, "Outside")
+        DB.AddCodeToCategory(Path, DB.GetCodeIdByName(Path, "Nature"), DB.GetCategoryIdByName(Path, "Outside"))
+        DB.AddCommentToDocLine(Path, Line, DB.NewComment(Path, "Garden memo", "text"))
+        Using Main As New MainForm
+            Main.Show()
+            Projects.Run(Main, "OpenProject", Path)
+            Main.DocumentToolStripComboBox.ComboBox.SelectedIndex = 1
+            Dim Row As DataGridViewRow = Projects.Grid(Main).Rows(0)
+            Assert.Equal("I like the garden.", Row.Cells(2).Value)
+            Assert.Equal("Garden memo", Row.Cells(3).Value)
+            Assert.Equal("Nature", Row.Cells(4).Value)
+            Assert.Equal("Outside", Row.Cells(5).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameDocumentRefusesSameEmptyAndExistingNamesThenRenames()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path)
+            DB.NewDocument(Path, "Notes", "notes.txt", "")
+            Modal.Answer(Function(f) TypeOf f Is RenameDocumentForm,
+                         Sub(f)
+                             Dim Dialog As RenameDocumentForm = CType(f, RenameDocumentForm)
+                             Assert.Equal("Rename to the same name?", Refusal(Dialog, "NewNameTextBox", "Interview"))
+                             Assert.Equal("New document name is missing.", Refusal(Dialog, "NewNameTextBox", ""))
+                             Assert.Equal("The document name does already exists.", Refusal(Dialog, "NewNameTextBox", "notes"))
+                             Dialog.Controls.Find("NewNameTextBox", True)(0).Text = "First interview"
+                             Modal.FindButton(Dialog, "OK").PerformClick()
+                         End Sub)
+            Main.RenameDocumentToolStripMenuItem.PerformClick()
+            Assert.Equal("Document: First interview", Main.DocumentTitleLabel.Text)
+            Assert.Equal("Document renamed to ""First interview""", Main.ToolStripStatusLabel1.Text)
+            Assert.Contains("First interview", Main.DocumentToolStripComboBox.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeleteDocumentAfterConfirmingKeepsManageCategoriesOnTheProject()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path)
+            DB.NewCategory(Path, "Outside")
+            Main.ManageCategoriesToolStripMenuItem.PerformClick()
+            Modal.Click("OK")
+            Main.DeleteDocumentToolStripMenuItem.PerformClick()
+            Assert.Equal(0, DB.GetDocumentIdByName(Path, "Interview"))
+            Assert.Equal("Document: (No documents in the project)", Main.DocumentTitleLabel.Text)
+            Using Manage As ManageCategoriesForm = CType(Projects.Field(Main, "ManageCategoriesForm"), ManageCategoriesForm)
+                Assert.Equal({"Outside"}, Manage.CategoriesListBox.Items.Cast(Of Object).Select(Function(i) i.ToString()))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentInformationShowsCountsAndSavesTheDescription()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path)
+            Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
+            DB.NewCode(Path, "Nature")
+            DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Id, 1), DB.GetCodeIdByName(Path, "Nature"))
+            Main.DocumentInformationToolStripMenuItem.PerformClick()
+            Dim Info As DocumentInfoForm = CType(Projects.Field(Main, "DocumentInfoForm"), DocumentInfoForm)
+            Assert.Contains("Created from file: interview.txt", Info.DocInfoTextBox.Text)
+            Assert.Contains("Number of lines: 3. Number of lines not blank: 2.", Info.DocInfoTextBox.Text)
+            Assert.Contains("Number of coded lines: 1. Number of distinct codes used: 1.", Info.DocInfoTextBox.Text)
+            Info.DocCommentsTextBox.Focus()
+            Info.DocCommentsTextBox.Text = "Talk in May"
+            Info.DocInfoTextBox.Focus()
+            Application.DoEvents()
+            Assert.Equal("Talk in May", DB.GetDocumentDescrption(Path, Id))
+            Info.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FindSelectsTheNextMatchingLineAndFindAllEveryOne()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path)
+            Dim Lines As DataGridView = Projects.Grid(Main)
+            Main.FindInDocumentTextToolStripMenuItem.PerformClick()
+            Main.FindButton.PerformClick()
+            Assert.Equal("No string to find.", Main.FindMessageLabel.Text)
+            Main.FindTextBox.Text = "GARDEN"
+            Main.FindButton.PerformClick()
+            Assert.True(Lines.Rows(0).Selected)
+            Assert.Contains("Found in line 1.", Main.ToolStripStatusLabel1.Text)
+            Main.FindButton.PerformClick()
+            Assert.True(Lines.Rows(2).Selected)
+            Assert.False(Lines.Rows(0).Selected)
+            Main.FindAllButton.PerformClick()
+            Assert.True(Lines.Rows(0).Selected AndAlso Lines.Rows(2).Selected)
+            Assert.False(Lines.Rows(1).Selected)
+            Main.FindTextBox.Text = "kitchen"
+            Main.FindAllButton.PerformClick()
+            Assert.Equal("Not found.", Main.FindMessageLabel.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DocumentDisplayFontChangesTheGridFontAndRowHeight()
+        Dim Path As String = Nothing
+        Using Main As MainForm = Projects.Opened(Path)
+            Dim Before As Integer = Projects.Grid(Main).Rows(0).Height
+            Modal.Answer(Function(f) Modal.FindButton(f, "Apply") IsNot Nothing,
+                         Sub(f)
+                             Dim Sizes As ListBox = f.Controls.OfType(Of ListBox).First(Function(l) l.Text = "8")
+                             Sizes.SelectedIndex = Sizes.Items.Cast(Of Object).ToList().FindIndex(Function(i) i.ToString() = "20")
+                             Modal.FindButton(f, "OK").PerformClick()
+                         End Sub)
+            Main.DocumentDisplayToolStripMenuItem.PerformClick()
+            Assert.Equal(20, Projects.Grid(Main).Font.Size)
+            Assert.Equal(Projects.Grid(Main).Font.Height + 4, Projects.Grid(Main).Rows(0).Height)
+            Assert.True(Projects.Grid(Main).Rows(0).Height > Before)
+        End Using
+    End Sub
+
+End Class

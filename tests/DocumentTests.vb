@@ -46,8 +46,7 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub NewDocumentFormRefusesEmptyTooLongAndExistingNames()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path), Dialog As New NewDocumentForm(Path)
+        Using Project As New Opened, Dialog As New NewDocumentForm(Project.Path)
             Dialog.Show()
             Assert.Equal("You must provide a name for the new document.", Refusal(Dialog, "DocumentNameTextBox", ""))
             Assert.Equal("The name is to long (51) maximum length is 50.", Refusal(Dialog, "DocumentNameTextBox", New String("x"c, 51)))
@@ -82,8 +81,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub RenameDocumentRefusesSameEmptyAndExistingNamesThenRenames()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path)
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
             DB.NewDocument(Path, "Notes", "notes.txt", "")
             Modal.Answer(Function(f) TypeOf f Is RenameDocumentForm,
                          Sub(f)
@@ -103,8 +102,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub DeleteDocumentAfterConfirmingKeepsManageCategoriesOnTheProject()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path)
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
             DB.NewCategory(Path, "Outside")
             Main.ManageCategoriesToolStripMenuItem.PerformClick()
             Modal.Click("OK")
@@ -119,8 +118,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub DocumentInformationShowsCountsAndSavesTheDescription()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path)
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
             DB.NewCode(Path, "Nature")
             DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Id, 1), DB.GetCodeIdByName(Path, "Nature"))
@@ -140,8 +139,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub FindSelectsTheNextMatchingLineAndFindAllEveryOne()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path)
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Dim Lines As DataGridView = Projects.Grid(Main)
             Main.FindInDocumentTextToolStripMenuItem.PerformClick()
             Main.FindButton.PerformClick()
@@ -164,8 +163,8 @@ Public Class DocumentTests
 
     <Fact>
     Public Sub DocumentDisplayFontChangesTheGridFontAndRowHeight()
-        Dim Path As String = Nothing
-        Using Main As MainForm = Projects.Opened(Path)
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Dim Before As Integer = Projects.Grid(Main).Rows(0).Height
             Modal.Answer(Function(f) Modal.FindButton(f, "Apply") IsNot Nothing,
                          Sub(f)

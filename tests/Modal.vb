@@ -73,21 +73,6 @@ Public Class Projects
         Return If(Target.GetType().GetField(Name, Flags), Target.GetType().GetField("_" & Name, Flags)).GetValue(Target)
     End Function
 
-    ''' <summary>A project with the document "Interview" of three lines, shown in a main window.</summary>
-    Public Shared Function Opened(ByRef Path As String) As MainForm
-        Path = NewProject()
-        DB.NewDocument(Path, "Interview", "interview.txt", "")
-        Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
-        DB.NewDocumentLine(Path, Id, 1, "I like the garden.")
-        DB.NewDocumentLine(Path, Id, 2, "")
-        DB.NewDocumentLine(Path, Id, 3, "The house is cold in the garden.")
-        Dim Main As New MainForm
-        Main.Show()
-        Run(Main, "OpenProject", Path)
-        Main.DocumentToolStripComboBox.ComboBox.SelectedIndex = 1
-        Return Main
-    End Function
-
     Public Shared Function Grid(ByVal Main As MainForm) As DataGridView
         Return CType(Field(Main, "DocumentDGV"), DataGridView)
     End Function
@@ -108,6 +93,35 @@ Public Class Projects
                          f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
                          Modal.FindButton(f, ButtonText).PerformClick()
                      End Sub)
+    End Sub
+
+End Class
+
+''' <summary>
+''' A project with the document "Interview" of three lines, shown in a main window. Disposing it
+''' clears the selection first: Mono's grid reports the rows it drops as a selection change, when
+''' the status bar that the main window writes it to is gone already.
+''' </summary>
+Public Class Opened
+    Implements IDisposable
+
+    Public ReadOnly Path As String = Projects.NewProject()
+    Public ReadOnly Main As New MainForm
+
+    Public Sub New()
+        DB.NewDocument(Path, "Interview", "interview.txt", "")
+        Dim Id As Integer = DB.GetDocumentIdByName(Path, "Interview")
+        DB.NewDocumentLine(Path, Id, 1, "I like the garden.")
+        DB.NewDocumentLine(Path, Id, 2, "")
+        DB.NewDocumentLine(Path, Id, 3, "The house is cold in the garden.")
+        Main.Show()
+        Projects.Run(Main, "OpenProject", Path)
+        Main.DocumentToolStripComboBox.ComboBox.SelectedIndex = 1
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Projects.Grid(Main).ClearSelection()
+        Main.Dispose()
     End Sub
 
 End Class

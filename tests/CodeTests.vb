@@ -1,0 +1,198 @@
+Public Class CodeTests
+
+    Private Shared Function Items(ByVal Box As Object) As String()
+        Return CType(Box, IEnumerable).Cast(Of Object).Select(Function(i) i.ToString()).ToArray()
+    End Function
+
+    Private Shared Sub Assign(ByVal Main As MainForm, ByVal Code As String, ByVal ParamArray Rows As Integer())
+        Projects.SelectRows(Main, Rows)
+        Main.CodeToolStripComboBox.Text = Code
+        Main.AddCodeToolStripButton.PerformClick()
+    End Sub
+
+    ''' <summary>Right-clicks the Codes column of this grid row and returns the menu it opens.</summary>
+    Private Shared Function RightClickCodes(ByVal Main As MainForm, ByVal Row As Integer) As ContextMenuStrip
+        Dim Lines As DocumentDGV = CType(Projects.Grid(Main), DocumentDGV)
+        Lines.ClickedCell = Lines.Rows(Row).Cells(DocumentDGV.CodeColIndex)
+        Lines.ClickedLineNo = CInt(Lines.Rows(Row).Cells(DocumentDGV.LineNoColIndex).Value)
+        Main.DocumentContextMenuStrip.Show(Main, New Point(10, 10))
+        Main.DocumentContextMenuStrip.Close()
+        Return Main.DocumentContextMenuStrip
+    End Function
+
+    <Fact>
+    Public Sub AssignCodeCreatesItAndShowsItOnTheSelectedLinesOnce()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Assign(Main, "Nature", 0)
+            Assign(Main, "Nature", 0, 2)
+            Assert.Equal("Nature", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Assert.Equal("Nature", Projects.Grid(Main).Rows(2).Cells(4).Value)
+            Assert.Equal({"Nature"}, Items(Main.SelectedCodesToolStripComboBox.Items))
+            Assert.Equal({"Nature"}, Items(Main.CodeToolStripComboBox.Items))
+            Projects.SelectRows(Main, 0)
+            Main.CodeToolStripComboBox.Text = ""
+            Main.CodeToolStripComboBox.Text = "Home"
+            Main.AssignCodeToolStripMenuItem.PerformClick()
+            Assert.Equal("Home, Nature", Projects.Grid(Main).Rows(0).Cells(4).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AssignRefusesANewCodeThatCodeNotOKRejects()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Dim Message As String = Nothing
+            Modal.Answer(Function(f) f.Text = "Code Error", Sub(f)
+                                                                 Message = Modal.AllText(f)
+                                                                 Modal.FindButton(f, "OK").PerformClick()
+                                                             End Sub)
+            Assign(Main, "a,b", 0)
+            Assert.Contains("A code can not contain comma.", Message)
+            Assert.Equal(0, DB.GetCodeIdByName(Path, "a,b"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CodeNotOKRefusesEmptyTooLongAndComma()
+        Dim ErrMsg As String = ""
+        Assert.True(Code.CodeNotOK(" ", ErrMsg))
+        Assert.Equal("The code is empty.", ErrMsg)
+        Assert.True(Code.CodeNotOK(" " & New String("x"c, 50), ErrMsg))
+        Assert.Equal("The code is too long (51), maximum length is 50.", ErrMsg)
+        Assert.False(Code.CodeNotOK(New String("x"c, 50), ErrMsg))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveCodeFromTheSelectedLinesDropsACodeLeftOnNoLine()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Assign(Main, "Nature", 0, 2)
+            Projects.SelectRows(Main, 0)
+            Main.SelectedCodesToolStripComboBox.SelectedItem = "Nature"
+            Main.RemoveCodeToolStripButton.PerformClick()
+            Assert.Equal("", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Assert.NotEqual(0, DB.GetCodeIdByName(Path, "Nature"))
+            Projects.SelectRows(Main, 2)
+            Main.SelectedCodesToolStripComboBox.SelectedItem = "Nature"
+            Main.RemoveCodeToolStripButton.PerformClick()
+            Assert.Equal(0, DB.GetCodeIdByName(Path, "Nature"))
+            Assert.Empty(Items(Main.CodeToolStripComboBox.Items))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightClickInTheCodesColumnAssignsAndRemovesCodes()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Assign(Main, "Nature", 0)
+            Assign(Main, "Home", 2)
+            Projects.SelectRows(Main, 0)
+            Dim Menu As ContextMenuStrip = RightClickCodes(Main, 0)
+            Dim AssignItem As ToolStripMenuItem = CType(Menu.Items(0), ToolStripMenuItem)
+            Assert.Equal("Assign code to selected lines", AssignItem.Text)
+            Assert.Equal({"Home", "Nature"}, Items(AssignItem.DropDownItems))
+            AssignItem.DropDownItems(0).PerformClick()
+            Assert.Equal("Home, Nature", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Dim RemoveItem As ToolStripMenuItem = CType(RightClickCodes(Main, 0).Items(1), ToolStripMenuItem)
+            Assert.Equal("Remove code from selected lines", RemoveItem.Text)
+            RemoveItem.DropDownItems(1).PerformClick()
+            Assert.Equal("Home", Projects.Grid(Main).Rows(0).Cells(4).Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameCodeToAFreeNameRenamesAndToAnExistingOneMerges()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Assign(Main, "Nature", 0)
+            Assign(Main, "Garden", 0, 2)
+            Main.CodeListToolStripMenuItem.PerformClick()
+            Dim Rename As Action(Of String, String) =
+                Sub(OldName, NewName)
+                    Modal.Answer(Function(f) TypeOf f Is RenameCodeForm,
+                                 Sub(f)
+                                     Dim Codes As ListBox = CType(f.Controls.Find("CodesListBox", True)(0), ListBox)
+                                     Codes.SelectedIndex = Items(Codes.Items).ToList().IndexOf(OldName)
+                                     Dim NewBox As Control = f.Controls.Find("NewCodeTextBox", True)(0)
+                                     NewBox.Text = OldName
+                                     Assert.False(f.ValidateChildren())
+                                     NewBox.Text = NewName
+                                     Modal.FindButton(f, "OK").PerformClick()
+                                 End Sub)
+                    Main.RenameCodeToolStripMenuItem.PerformClick()
+                End Sub
+            Rename("Nature", "Outdoors")
+            Assert.Equal("Garden, Outdoors", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Modal.Click("Yes")
+            Rename("Outdoors", "garden")
+            Assert.Equal("Garden", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Assert.Equal(0, DB.GetCodeIdByName(Path, "Outdoors"))
+            Assert.Equal({"Garden"}, Items(Main.CodeToolStripComboBox.Items))
+            Dim List As CodeListForm = CType(Projects.Field(Main, "CodeListForm"), CodeListForm)
+            Assert.Equal("Garden", List.ResultDGV.Rows(0).Cells(1).Value)
+            Assert.Equal(1, List.ResultDGV.Rows.Count)
+            List.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CodeListCountsPassagesWithCategoriesForProjectOrCheckedDocuments()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            DB.NewDocument(Path, "Notes", "notes.txt", "")
+            Dim Notes As Integer = DB.GetDocumentIdByName(Path, "Notes")
+            DB.NewDocumentLine(Path, Notes, 1, "garden again")
+            Assign(Main, "Nature", 0, 1, 2)
+            DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Notes, 1), DB.GetCodeIdByName(Path, "Nature"))
+            DB.NewCategory(Path, "Outside")
+            DB.AddCodeToCategory(Path, DB.GetCodeIdByName(Path, "Nature"), DB.GetCategoryIdByName(Path, "Outside"))
+            Main.CodeListToolStripMenuItem.PerformClick()
+            Using List As CodeListForm = CType(Projects.Field(Main, "CodeListForm"), CodeListForm)
+                Assert.Equal("Nature", List.ResultDGV.Rows(0).Cells(1).Value)
+                Assert.Equal(3, List.ResultDGV.Rows(0).Cells(2).Value)
+                Assert.Equal("Outside", List.ResultDGV.Rows(0).Cells(3).Value)
+                List.DocumentRadioButton.Checked = True
+                List.DocumentCheckedListBox.SetItemChecked(1, True)
+                List.DocumentCheckedListBox.SelectedIndex = 1
+                Assert.Equal(1, List.ResultDGV.Rows(0).Cells(2).Value)
+                Assign(Main, "Home", 0)
+                List.DocumentCheckedListBox.SetItemChecked(0, True)
+                List.DocumentCheckedListBox.SelectedIndex = 0
+                Assert.Equal({"Home", "Nature"}, List.ResultDGV.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchByCodeJoinsCodesWithOrAndAndNotGroupedByDocument()
+        Using Project As New Opened
+            Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            Assign(Main, "Nature", 0, 2)
+            Assign(Main, "Home", 2)
+            Dim Results As New List(Of String())
+            Modal.Answer(Function(f) TypeOf f Is SearchByCodeForm,
+                         Sub(f)
+                             Dim Search As SearchByCodeForm = CType(f, SearchByCodeForm)
+                             Dim Lines = Function() CType(Projects.Field(Search, "ResultDGV"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
+                             Dim Pick = Sub(Name As String) Search.CodesListBox.SelectedIndex = Items(Search.CodesListBox.Items).ToList().IndexOf(Name)
+                             Pick("Nature")
+                             Results.Add(Lines())
+                             Search.OperatorComboBox.SelectedItem = "AND NOT"
+                             Pick("Home")
+                             Results.Add(Lines())
+                             Search.ClearButton.PerformClick()
+                             Pick("Home")
+                             Search.OperatorComboBox.SelectedItem = "OR"
+                             Pick("Nature")
+                             Results.Add(Lines())
+                             f.Close()
+                         End Sub)
+            Main.SearchByCodeToolStripMenuItem.PerformClick()
+            Assert.Equal({"", "", "1", "", "3"}, Results(0))
+            Assert.Equal({"", "", "1"}, Results(1))
+            Assert.Equal({"", "", "1", "", "3"}, Results(2))
+        End Using
+    End Sub
+
+End Class

@@ -6,7 +6,7 @@ Imports System.IO
 
 Public Class CodeListForm
     Dim WithEvents MainForm As MainForm
-    Dim WithEvents ManageCategoriesForm As ManageCategoriesForm
+    Friend WithEvents ManageCategoriesForm As ManageCategoriesForm
     Dim ProjectPath As String = ""
     Dim CodeDS As DataSet
     Dim DocIdList As String

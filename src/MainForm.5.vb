@@ -173,6 +173,7 @@ Partial Public Class MainForm
             CodeListForm = New CodeListForm(Me)
             ' An owned form stays above this window and is minimised and closed with it.
             CodeListForm.Owner = Me
+            CodeListForm.ManageCategoriesForm = ManageCategoriesForm
             ' Fyll listbox
             CodeListForm.InitProject(CurrentProject.ProjectPath)
         End If
@@ -187,6 +188,7 @@ Partial Public Class MainForm
         If ManageCategoriesForm Is Nothing Then
             ManageCategoriesForm = New ManageCategoriesForm(Me)
             ManageCategoriesForm.SetProject(CurrentProject.ProjectPath)
+            If CodeListForm IsNot Nothing Then CodeListForm.ManageCategoriesForm = ManageCategoriesForm
         End If
         ManageCategoriesForm.Show()
     End Sub

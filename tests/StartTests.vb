@@ -32,6 +32,15 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub HelpPointsAtTheHelpFileNextToTheProgram()
+        Using Main As New MainForm
+            Main.Show()
+            Assert.True(File.Exists(Main.HelpProvider1.HelpNamespace))
+            Assert.Equal(Path.Combine(Application.StartupPath, "OpenCode.chm"), Path.GetFullPath(Main.HelpProvider1.HelpNamespace.Replace("\", "/")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CategoryNotOKRefusesEmptyTooLongAndComma()
         Dim ErrMsg As String = "unchanged"
         Assert.False(Category.CategoryNotOK("Feelings", ErrMsg))

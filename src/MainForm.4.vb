@@ -408,6 +408,8 @@ Partial Public Class MainForm
         Me.DocumentInfoForm.Show()
     End Sub
 
+    Private RemovingDocumentPlaceholder As Boolean
+
     Private Sub DocumentToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DocumentToolStripComboBox.SelectedIndexChanged
         Dim newDocumentId As Integer
         Dim newDocumentName As String
@@ -418,7 +420,7 @@ Partial Public Class MainForm
         ' The first item may be the placeholder, so the combo index is one more than the index
         ' into CurrentProject.Documents until the placeholder is removed. Combo items and document
         ' rows must stay in the same order for this mapping to hold.
-        If Me.DocumentToolStripComboBox.SelectedIndex = -1 Then Return
+        If Me.DocumentToolStripComboBox.SelectedIndex = -1 Or RemovingDocumentPlaceholder Then Return
         newDocumentIndex = DocumentToolStripComboBox.SelectedIndex
         If Me.DocumentToolStripComboBox.Items(0).ToString = SELECTDOCSTRING Then
             newDocumentIndex = newDocumentIndex - 1
@@ -438,10 +440,13 @@ Partial Public Class MainForm
         CurrentDocument = CurrentProject.CurrentDocument.Lines
         ShowDocument()
         ' The placeholder goes only after a document has loaded, so a failed load still leaves it
-        ' in place. If removing it raises this handler again, the index now maps to the current
-        ' document and the check against CurrentProject.CurrentDocument.Id returns early.
+        ' in place. Removing it raises this handler again, with indexes that may still count the
+        ' placeholder, so those calls are skipped and the loaded document is selected again.
         If Me.DocumentToolStripComboBox.Items(0).ToString = SELECTDOCSTRING Then
+            RemovingDocumentPlaceholder = True
             Me.DocumentToolStripComboBox.Items.RemoveAt(0)
+            Me.DocumentToolStripComboBox.SelectedItem = newDocumentName
+            RemovingDocumentPlaceholder = False
         End If
 
         Duration = DateTime.Now.Subtract(start)

@@ -122,6 +122,38 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub TheListsAndSearchesPreviewTheirTables()
+        Using Project As New Opened
+            Dim Main As MainForm = Long150(Project)
+            Dim Previewed As New List(Of Integer)
+            Dim PreviewIn = Sub(Window As Form, Pick As Action)
+                                If Pick IsNot Nothing Then Pick()
+                                Modal.Answer(Function(f) TypeOf f Is PrintPreviewDialog,
+                                             Sub(f)
+                                                 Previewed.Add(Pages(CType(f, PrintPreviewDialog).Document))
+                                                 f.Close()
+                                             End Sub)
+                                CType(Window.Controls.Find("ToolStrip1", True)(0), ToolStrip).Items("PrintPreviewToolStripButton").PerformClick()
+                            End Sub
+            Main.CodeListToolStripMenuItem.PerformClick()
+            Using List As CodeListForm = CType(Projects.Field(Main, "CodeListForm"), CodeListForm)
+                PreviewIn(List, Nothing)
+            End Using
+            For Each Search As Tuple(Of ToolStripMenuItem, Func(Of Form, Boolean), Action(Of Form)) In {
+                    Tuple.Create(Main.CategoryListToolStripMenuItem, CType(Function(f) TypeOf f Is CategoryListForm, Func(Of Form, Boolean)), CType(Nothing, Action(Of Form))),
+                    Tuple.Create(Main.SearchByCodeToolStripMenuItem, CType(Function(f) TypeOf f Is SearchByCodeForm, Func(Of Form, Boolean)), CType(Sub(f) CType(f, SearchByCodeForm).CodesListBox.SelectedIndex = 0, Action(Of Form))),
+                    Tuple.Create(Main.SearchByCategoryToolStripMenuItem, CType(Function(f) TypeOf f Is SeachByCategoryForm, Func(Of Form, Boolean)), CType(Sub(f) CType(f, SeachByCategoryForm).CategoriesListBox.SelectedIndex = 0, Action(Of Form)))}
+                Modal.Answer(Search.Item2, Sub(f)
+                                               PreviewIn(f, If(Search.Item3 Is Nothing, Nothing, Sub() Search.Item3.Invoke(f)))
+                                               f.Close()
+                                           End Sub)
+                Search.Item1.PerformClick()
+            Next
+            Assert.Equal({1, 1, 1, 1}, Previewed)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LinesPerPageFollowTheLineSpacing()
         Using Project As New Opened
             Dim Main As MainForm = Long150(Project)

@@ -12,6 +12,14 @@ Public Class MemoTests
         Application.DoEvents()
     End Sub
 
+    Private Shared Function GardenMemoOnLines1And3(ByVal Path As String, ByVal Text As String) As Integer
+        Dim Id As Integer = DB.NewComment(Path, "Garden memo", Text)
+        For Each LineNo As Integer In {1, 3}
+            DB.AddCommentToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, DB.GetDocumentIdByName(Path, "Interview"), LineNo), Id)
+        Next
+        Return Id
+    End Function
+
     Private Shared Function Memos(ByVal Main As MainForm) As String()
         Return Projects.Grid(Main).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)).ToArray()
     End Function
@@ -42,10 +50,7 @@ Public Class MemoTests
     Public Sub ShowMemoSavesEditedTextAndRenamesItOnEveryLine()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
-            Dim Id As Integer = DB.NewComment(Path, "Garden memo", "old text")
-            For Each LineNo As Integer In {1, 3}
-                DB.AddCommentToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, DB.GetDocumentIdByName(Path, "Interview"), LineNo), Id)
-            Next
+            Dim Id As Integer = GardenMemoOnLines1And3(Path, "old text")
             DB.NewComment(Path, "Other", "")
             Projects.SelectRows(Main, 0)
             Assert.True(Main.ShowEditMemoToolStripMenuItem.Enabled)
@@ -86,10 +91,7 @@ Public Class MemoTests
     Public Sub DeleteMemoTakesItOffTheSelectedLinesAndRemovesAMemoLeftOnNone()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
-            Dim Id As Integer = DB.NewComment(Path, "Garden memo", "")
-            For Each LineNo As Integer In {1, 3}
-                DB.AddCommentToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, DB.GetDocumentIdByName(Path, "Interview"), LineNo), Id)
-            Next
+            Dim Id As Integer = GardenMemoOnLines1And3(Path, "")
             Projects.SelectRows(Main, 1)
             Assert.False(Main.DeleteMemoToolStripMenuItem.Enabled)
             Projects.SelectRows(Main, 0)

@@ -52,8 +52,8 @@ Public Class DocumentDGV
         MyBase.ReadOnly = True
         MyBase.RowHeadersWidth = 25
         MyBase.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
-        ' Rows are four pixels taller than the font, so a 13-pixel font gives 17-pixel rows.
-        MyBase.RowTemplate.Height = Me.Font.Height + 4
+        ' Rows are six pixels taller than the font, so a 13-pixel font gives 19-pixel rows.
+        MyBase.RowTemplate.Height = Me.Font.Height + 6
         MyBase.Size = New System.Drawing.Size(698, 305)
 
     End Sub

@@ -384,10 +384,11 @@ Partial Public Class MainForm
         Dim FD As New FontDialog
         FD.Font = Me.DocumentDGV.Font
         If FD.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
-            ' The row height is the font height plus 4 px of padding. The template only affects
+            ' The row height is the font height plus 6 px of padding. The template only affects
             ' rows added later, so the existing rows are resized in the loop below.
-            Me.DocumentDGV.RowTemplate.Height = FD.Font.Height + 4
+            Me.DocumentDGV.RowTemplate.Height = FD.Font.Height + 6
             Me.DocumentDGV.Font = FD.Font
+            Me.DocumentDGV.DefaultCellStyle.Font = FD.Font
             Me.DocumentTitleLabel.Font.Dispose()
             Me.DocumentTitleLabel.Font = New Font(FD.Font, FontStyle.Bold)
             Dim CurrentRow As DataGridViewRow

@@ -27,8 +27,8 @@ Public Class ResultDGV
         Me.ReadOnly = True
         Me.RowHeadersWidth = 25
         Me.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
-        ' Four pixels taller than the font, as in DocumentDGV.
-        Me.RowTemplate.Height = Me.Font.Height + 4
+        ' Six pixels taller than the font, as in DocumentDGV.
+        Me.RowTemplate.Height = Me.Font.Height + 6
         Me.Size = New System.Drawing.Size(698, 305)
 
     End Sub

@@ -6,6 +6,19 @@ Public Class DocumentTests
         Return CType(Dialog.Controls("ErrorMessageLabel"), Label).Text
     End Function
 
+    ''' <summary>How many dark pixels the grid draws inside this cell: its text as the screen shows it.</summary>
+    Public Shared Function DarkPixels(ByVal Grid As DataGridView, ByVal Row As Integer, ByVal Column As Integer) As Integer
+        Dim Cell As Rectangle = Grid.GetCellDisplayRectangle(Column, Row, False)
+        Using Picture As New Bitmap(Grid.Width, Grid.Height)
+            Grid.DrawToBitmap(Picture, New Rectangle(0, 0, Grid.Width, Grid.Height))
+            For X As Integer = Cell.Left To Cell.Right - 1
+                For Y As Integer = Cell.Top To Cell.Bottom - 1
+                    If Picture.GetPixel(X, Y).GetBrightness() < 0.4 Then DarkPixels += 1
+                Next
+            Next
+        End Using
+    End Function
+
     <Fact>
     Public Sub ImportSplitsLongLinesKeepsBlankOnesAndShowsTheDocument()
         Dim Path As String = Projects.NewProject()
@@ -26,6 +39,7 @@ Public Class DocumentTests
             Assert.Equal("", Lines.Rows(1).Cells(2).Value)
             Assert.Equal(New String("a"c, 30), Lines.Rows(2).Cells(2).Value)
             Assert.Equal(New String("b"c, 40), Lines.Rows(3).Cells(2).Value)
+            Assert.True(DarkPixels(Lines, 0, 2) > 0)
             Assert.Equal("Document: Talk", Main.DocumentTitleLabel.Text)
             Assert.Contains("Talk", Main.DocumentToolStripComboBox.Items.Cast(Of Object).Select(Function(i) i.ToString()))
             Assert.Equal("A talk", DB.GetDocumentDescrption(Path, DB.GetDocumentIdByName(Path, "Talk")))
@@ -162,10 +176,11 @@ Public Class DocumentTests
     End Sub
 
     <Fact>
-    Public Sub DocumentDisplayFontChangesTheGridFontAndRowHeight()
+    Public Sub DocumentDisplayFontChangesTheCellsFontAndRowHeight()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Dim Before As Integer = Projects.Grid(Main).Rows(0).Height
+            Dim Small As Integer = DarkPixels(Projects.Grid(Main), 0, 2)
             Modal.Answer(Function(f) Modal.FindButton(f, "Apply") IsNot Nothing,
                          Sub(f)
                              Dim Sizes As ListBox = f.Controls.OfType(Of ListBox).First(Function(l) l.Text = "8")
@@ -174,8 +189,10 @@ Public Class DocumentTests
                          End Sub)
             Main.DocumentDisplayToolStripMenuItem.PerformClick()
             Assert.Equal(20, Projects.Grid(Main).Font.Size)
-            Assert.Equal(Projects.Grid(Main).Font.Height + 4, Projects.Grid(Main).Rows(0).Height)
+            Assert.Equal(20, Projects.Grid(Main).Rows(0).Cells(2).InheritedStyle.Font.Size)
+            Assert.Equal(Projects.Grid(Main).Font.Height + 6, Projects.Grid(Main).Rows(0).Height)
             Assert.True(Projects.Grid(Main).Rows(0).Height > Before)
+            Assert.True(DarkPixels(Projects.Grid(Main), 0, 2) > Small)
         End Using
     End Sub
 

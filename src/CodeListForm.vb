@@ -64,6 +64,7 @@ Public Class CodeListForm
         ProjectLabel.Text = "Project: " & Path.GetFileNameWithoutExtension(CurrentProjectPath)
         CodeDS = DB.GetTableForCodeCount(CurrentProjectPath, DocIdList)
         Dim prevLine As Integer
+        Dim prevDoc As Integer
         Dim rctr As Integer
         Dim R As DataRow
         Dim curCode As String
@@ -86,9 +87,9 @@ Public Class CodeListForm
                 curCode = R("Code")
                 prevLine = CodeDS.Tables(0).Rows(rctr)("LineNo")
                 CodeCount = 1
-            ElseIf curCode <> CStr(R("Code")) OrElse prevLine + 1 <> CInt(CodeDS.Tables(0).Rows(rctr)("LineNo")) Then
-                ' Same code but a gap in line numbers, so a new passage of the current code
-                ' starts.
+            ElseIf curCode <> CStr(R("Code")) OrElse prevLine + 1 <> CInt(CodeDS.Tables(0).Rows(rctr)("LineNo")) OrElse prevDoc <> CInt(R("DocumentId")) Then
+                ' Same code but a gap in line numbers or another document, so a new passage of
+                ' the current code starts.
                 If curCode = CStr(CodeDS.Tables(0).Rows(rctr)("Code")) Then
                     CodeCount += 1
                 Else
@@ -106,6 +107,7 @@ Public Class CodeListForm
             ' Updated on every row so each consecutive line extends the current passage instead of
             ' starting a new one.
             prevLine = CodeDS.Tables(0).Rows(rctr)("LineNo")
+            prevDoc = R("DocumentId")
         Next
         ' CodeCount stays 0 only when the query returned no rows, so an empty result adds no blank
         ' row.

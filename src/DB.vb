@@ -529,10 +529,9 @@ Public Class DB
           "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
-        ' SqlSelection is appended after AND and must be a complete condition on DocLineCode
-        ' columns. A condition containing OR has to be in parentheses; otherwise AND binds
-        ' tighter and rows with other codes can match.
-        Dim sqlString As String = "Delete From DocLineCode Where CodeId=@CodeId AND " & SqlSelection
+        ' SqlSelection is a complete condition on DocLineCode columns; it is put in parentheses,
+        ' so an OR inside it does not bind looser than the AND.
+        Dim sqlString As String = "Delete From DocLineCode Where CodeId=@CodeId AND (" & SqlSelection & ")"
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.Parameters.Add("@CodeId", OleDbType.Integer).Value = CodeId
         DatabaseCommand.CommandType = CommandType.Text
@@ -1613,9 +1612,8 @@ Public Class DB
 
         Dim sqlString As String = "SELECT DocLine.DocLineId, Docline.Text, Document.DocumentName, DocLine.LineNo,  '' as Codes, '' as Categories "
         sqlString &= "From DocLine Inner join Document on DocLine.DocumentID=Document.DocumentId "
-        sqlString &= "WHERE " & CodeSelection
-        ' CodeSelection is followed directly by AND with no space before it. It must end in a
-        ' space or a closing parenthesis, and an OR inside it needs parentheses.
+        ' CodeSelection is put in parentheses, so an OR inside it does not bind looser than the AND.
+        sqlString &= "WHERE (" & CodeSelection & ") "
         sqlString &= "AND DocLine.DocumentId in(" & DocumentIdList & ") "
         sqlString &= " Order by Document.DocumentName,DocLine.LineNo "
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)

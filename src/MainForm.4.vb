@@ -365,10 +365,13 @@ Partial Public Class MainForm
             Dim RenameCodeForm As New RenameCodeForm
             RenameCodeForm.Init(CurrentProject.ProjectPath)
             ' A code name can appear on any line, so the code and category columns of every row
-            ' are recopied once the dialog is confirmed.
+            ' of a shown document are read again and recopied once the dialog is confirmed.
             If RenameCodeForm.ShowDialog() = DialogResult.OK Then
-                CurrentProject.CurrentDocument.UpdateDocumentCodes()
-                UpdateCodeAndCategory()
+                If CurrentDocument IsNot Nothing Then
+                    CurrentProject.CurrentDocument.UpdateDocumentCodes()
+                    CurrentProject.CurrentDocument.UpdateDocumentCategories()
+                    UpdateCodeAndCategory()
+                End If
                 ShowCodes()
                 ShowSelectedCodes()
                 ToolStripStatusLabel1.Text = "Code renamed."

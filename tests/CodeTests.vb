@@ -64,20 +64,22 @@ Public Class CodeTests
     End Sub
 
     <Fact>
-    Public Sub RemoveCodeFromTheSelectedLinesDropsACodeLeftOnNoLine()
+    Public Sub RemoveCodeFromTheSelectedLinesKeepsTheirOtherCodesAndDropsACodeLeftOnNoLine()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Assign(Main, "Nature", 0, 2)
+            Assign(Main, "Home", 2)
             Projects.SelectRows(Main, 0)
             Main.SelectedCodesToolStripComboBox.SelectedItem = "Nature"
             Main.RemoveCodeToolStripButton.PerformClick()
             Assert.Equal("", Projects.Grid(Main).Rows(0).Cells(4).Value)
             Assert.NotEqual(0, DB.GetCodeIdByName(Path, "Nature"))
-            Projects.SelectRows(Main, 2)
+            Projects.SelectRows(Main, 0, 2)
             Main.SelectedCodesToolStripComboBox.SelectedItem = "Nature"
             Main.RemoveCodeToolStripButton.PerformClick()
+            Assert.Equal("Home", Projects.Grid(Main).Rows(2).Cells(4).Value)
             Assert.Equal(0, DB.GetCodeIdByName(Path, "Nature"))
-            Assert.Empty(Items(Main.CodeToolStripComboBox.Items))
+            Assert.Equal({"Home"}, Items(Main.CodeToolStripComboBox.Items))
         End Using
     End Sub
 
@@ -105,6 +107,9 @@ Public Class CodeTests
     Public Sub RenameCodeToAFreeNameRenamesAndToAnExistingOneMerges()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
+            DB.NewCode(Path, "Nature")
+            DB.NewCategory(Path, "Outside")
+            DB.AddCodeToCategory(Path, DB.GetCodeIdByName(Path, "Nature"), DB.GetCategoryIdByName(Path, "Outside"))
             Assign(Main, "Nature", 0)
             Assign(Main, "Garden", 0, 2)
             Main.CodeListToolStripMenuItem.PerformClick()
@@ -124,9 +129,11 @@ Public Class CodeTests
                 End Sub
             Rename("Nature", "Outdoors")
             Assert.Equal("Garden, Outdoors", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Assert.Equal("Outside", Projects.Grid(Main).Rows(0).Cells(5).Value)
             Modal.Click("Yes")
             Rename("Outdoors", "garden")
             Assert.Equal("Garden", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Assert.Equal("", Projects.Grid(Main).Rows(0).Cells(5).Value)
             Assert.Equal(0, DB.GetCodeIdByName(Path, "Outdoors"))
             Assert.Equal({"Garden"}, Items(Main.CodeToolStripComboBox.Items))
             Dim List As CodeListForm = CType(Projects.Field(Main, "CodeListForm"), CodeListForm)
@@ -137,14 +144,36 @@ Public Class CodeTests
     End Sub
 
     <Fact>
+    Public Sub RenameCodeBeforeADocumentIsShownRenamesIt()
+        Dim Path As String = Projects.NewProject()
+        DB.NewCode(Path, "Nature")
+        Using Main As New MainForm
+            Main.Show()
+            Projects.Run(Main, "OpenProject", Path)
+            Modal.Answer(Function(f) TypeOf f Is RenameCodeForm,
+                         Sub(f)
+                             CType(f.Controls.Find("CodesListBox", True)(0), ListBox).SelectedIndex = 0
+                             f.Controls.Find("NewCodeTextBox", True)(0).Text = "Outdoors"
+                             Modal.FindButton(f, "OK").PerformClick()
+                         End Sub)
+            Main.RenameCodeToolStripMenuItem.PerformClick()
+            Assert.Equal("Code renamed.", Main.ToolStripStatusLabel1.Text)
+            Assert.Equal({"Outdoors"}, Items(Main.CodeToolStripComboBox.Items))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CodeListCountsPassagesWithCategoriesForProjectOrCheckedDocuments()
         Using Project As New Opened
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
             DB.NewDocument(Path, "Notes", "notes.txt", "")
             Dim Notes As Integer = DB.GetDocumentIdByName(Path, "Notes")
-            DB.NewDocumentLine(Path, Notes, 1, "garden again")
+            For LineNo As Integer = 1 To 4
+                DB.NewDocumentLine(Path, Notes, LineNo, "garden again")
+            Next
             Assign(Main, "Nature", 0, 1, 2)
-            DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Notes, 1), DB.GetCodeIdByName(Path, "Nature"))
+            ' Notes line 4 follows Interview line 3 in the query's order, but starts a passage of its own.
+            DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Notes, 4), DB.GetCodeIdByName(Path, "Nature"))
             DB.NewCategory(Path, "Outside")
             DB.AddCodeToCategory(Path, DB.GetCodeIdByName(Path, "Nature"), DB.GetCategoryIdByName(Path, "Outside"))
             Main.CodeListToolStripMenuItem.PerformClick()
@@ -170,6 +199,12 @@ Public Class CodeTests
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Assign(Main, "Nature", 0, 2)
             Assign(Main, "Home", 2)
+            DB.NewDocument(Path, "Notes", "notes.txt", "")
+            Dim Notes As Integer = DB.GetDocumentIdByName(Path, "Notes")
+            DB.NewDocumentLine(Path, Notes, 1, "garden again")
+            For Each Name As String In {"Nature", "Home"}
+                DB.AddcodeToDocLine(Path, DB.GetDocLineIdByDocIdAndLineNo(Path, Notes, 1), DB.GetCodeIdByName(Path, Name))
+            Next
             Dim Results As New List(Of String())
             Modal.Answer(Function(f) TypeOf f Is SearchByCodeForm,
                          Sub(f)
@@ -186,12 +221,20 @@ Public Class CodeTests
                              Search.OperatorComboBox.SelectedItem = "OR"
                              Pick("Nature")
                              Results.Add(Lines())
+                             Search.DocumentsRadioButton.Checked = True
+                             Search.DocumentCheckedListBox.SetItemChecked(1, True)
+                             Search.DocumentCheckedListBox.SelectedIndex = 1
+                             Pick("Nature")
+                             Search.OperatorComboBox.SelectedItem = "OR"
+                             Pick("Home")
+                             Results.Add(Lines())
                              f.Close()
                          End Sub)
             Main.SearchByCodeToolStripMenuItem.PerformClick()
-            Assert.Equal({"", "", "1", "", "3"}, Results(0))
+            Assert.Equal({"", "", "1", "", "3", "", "", "", "1"}, Results(0))
             Assert.Equal({"", "", "1"}, Results(1))
-            Assert.Equal({"", "", "1", "", "3"}, Results(2))
+            Assert.Equal(Results(0), Results(2))
+            Assert.Equal({"", "", "1"}, Results(3))
         End Using
     End Sub
 

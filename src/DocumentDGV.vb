@@ -107,6 +107,19 @@ Public Class DocumentDGV
         Me.ClearSelection()
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid selects the clicked row alone for every mouse button; a right-click on a
+    ''' selected line keeps the selection, as on Windows, and is only recorded for the context menu.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        Dim hti As DataGridView.HitTestInfo = Me.HitTest(e.X, e.Y)
+        If e.Button = Windows.Forms.MouseButtons.Right AndAlso hti.RowIndex >= 0 AndAlso Rows(hti.RowIndex).Selected Then
+            DocumentDGV_MouseDown(Me, e)
+        Else
+            MyBase.OnMouseDown(e)
+        End If
+    End Sub
+
     Private Sub DocumentDGV_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
 
         ' Recorded for every mouse button, before the right-button check.

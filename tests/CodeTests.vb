@@ -10,16 +10,6 @@ Public Class CodeTests
         Main.AddCodeToolStripButton.PerformClick()
     End Sub
 
-    ''' <summary>Right-clicks the Codes column of this grid row and returns the menu it opens.</summary>
-    Private Shared Function RightClickCodes(ByVal Main As MainForm, ByVal Row As Integer) As ContextMenuStrip
-        Dim Lines As DocumentDGV = CType(Projects.Grid(Main), DocumentDGV)
-        Lines.ClickedCell = Lines.Rows(Row).Cells(DocumentDGV.CodeColIndex)
-        Lines.ClickedLineNo = CInt(Lines.Rows(Row).Cells(DocumentDGV.LineNoColIndex).Value)
-        Main.DocumentContextMenuStrip.Show(Main, New Point(10, 10))
-        Main.DocumentContextMenuStrip.Close()
-        Return Main.DocumentContextMenuStrip
-    End Function
-
     <Fact>
     Public Sub AssignCodeCreatesItAndShowsItOnTheSelectedLinesOnce()
         Using Project As New Opened
@@ -89,17 +79,22 @@ Public Class CodeTests
             Dim Main As MainForm = Project.Main, Path As String = Project.Path
             Assign(Main, "Nature", 0)
             Assign(Main, "Home", 2)
-            Projects.SelectRows(Main, 0)
-            Dim Menu As ContextMenuStrip = RightClickCodes(Main, 0)
+            Projects.SelectRows(Main, 0, 2)
+            Dim Menu As ContextMenuStrip = Projects.RightClick(Main, 2, DocumentDGV.CodeColIndex)
+            Assert.True(Projects.Grid(Main).Rows(0).Selected AndAlso Projects.Grid(Main).Rows(2).Selected)
             Dim AssignItem As ToolStripMenuItem = CType(Menu.Items(0), ToolStripMenuItem)
             Assert.Equal("Assign code to selected lines", AssignItem.Text)
             Assert.Equal({"Home", "Nature"}, Items(AssignItem.DropDownItems))
             AssignItem.DropDownItems(0).PerformClick()
             Assert.Equal("Home, Nature", Projects.Grid(Main).Rows(0).Cells(4).Value)
-            Dim RemoveItem As ToolStripMenuItem = CType(RightClickCodes(Main, 0).Items(1), ToolStripMenuItem)
+            Assert.Equal("Home", Projects.Grid(Main).Rows(2).Cells(4).Value)
+            Dim RemoveItem As ToolStripMenuItem = CType(Projects.RightClick(Main, 0, DocumentDGV.CodeColIndex).Items(1), ToolStripMenuItem)
             Assert.Equal("Remove code from selected lines", RemoveItem.Text)
             RemoveItem.DropDownItems(1).PerformClick()
             Assert.Equal("Home", Projects.Grid(Main).Rows(0).Cells(4).Value)
+            Projects.SelectRows(Main, 0)
+            Projects.RightClick(Main, 2, DocumentDGV.CodeColIndex)
+            Assert.Equal({2}, Projects.Grid(Main).SelectedRows.Cast(Of DataGridViewRow).Select(Function(r) r.Index))
         End Using
     End Sub
 

@@ -76,12 +76,8 @@ Public Class MemoTests
             Dim Main As MainForm = Project.Main
             DB.NewComment(Project.Path, "Garden memo", "")
             Projects.SelectRows(Main, 0, 2)
-            Dim Lines As DocumentDGV = CType(Projects.Grid(Main), DocumentDGV)
-            Lines.ClickedCell = Lines.Rows(0).Cells(DocumentDGV.MemoColIndex)
-            Lines.ClickedLineNo = 1
-            Main.DocumentContextMenuStrip.Show(Main, New Point(10, 10))
-            Main.DocumentContextMenuStrip.Close()
-            Dim AddItem As ToolStripMenuItem = Main.DocumentContextMenuStrip.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Add Memo to selected lines")
+            Dim Menu As ContextMenuStrip = Projects.RightClick(Main, 0, DocumentDGV.MemoColIndex)
+            Dim AddItem As ToolStripMenuItem = Menu.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "Add Memo to selected lines")
             AddItem.DropDownItems(0).PerformClick()
             Assert.Equal({"Garden memo", "", "Garden memo"}, Memos(Main))
         End Using

@@ -86,6 +86,15 @@ Public Class Projects
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Right-clicks this cell of the document grid as a user would and returns the menu it opens.</summary>
+    Public Shared Function RightClick(ByVal Main As MainForm, ByVal Row As Integer, ByVal Column As Integer) As ContextMenuStrip
+        Dim Cell As Rectangle = Grid(Main).GetCellDisplayRectangle(Column, Row, False)
+        Run(Grid(Main), "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, Cell.X + 2, Cell.Y + 2, 0))
+        Main.DocumentContextMenuStrip.Show(Main, New Point(10, 10))
+        Main.DocumentContextMenuStrip.Close()
+        Return Main.DocumentContextMenuStrip
+    End Function
+
     ''' <summary>Answers the next file dialog with this path.</summary>
     Public Shared Sub AnswerFileDialog(ByVal Path As String, ByVal ButtonText As String)
         Modal.Answer(Function(f) Modal.FindButton(f, ButtonText) IsNot Nothing AndAlso f.Controls.OfType(Of ComboBox).Any(),

@@ -204,7 +204,8 @@ Public Class ManageCategoriesForm
             Dim FRM As New RenameCategoryForm
             FRM.Init(ProjectPath, CurrentCategoryId, CategoriesListBox.SelectedItem)
             If FRM.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ShowCategories(CurrentCategoryId)
+                ' After a merge this selects the category merged into, and loads its codes.
+                ShowCategories(FRM.categoryId)
             End If
         End If
         RaiseEvent CategoryChange()

@@ -24,13 +24,13 @@ Public Class NewCategoryForm
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
         Dim CategoryId As Integer = DB.GetCategoryIdByName(ProjectPath, NewCategoryTextBox.Text)
         If CategoryId <> 0 Then
+            ' The OK button sets no DialogResult, so the dialog stays open with the message.
             ErrorMessageLabel.Text = "Category """ & NewCategoryTextBox.Text & """ already exists."
-            ' None overrides the OK button's DialogResult, so the dialog stays open.
-            DialogResult = Windows.Forms.DialogResult.None
             Return
         Else
             DB.NewCategory(ProjectPath, NewCategoryTextBox.Text)
             NewCategoryId = DB.GetCategoryIdByName(ProjectPath, NewCategoryTextBox.Text)
+            DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 

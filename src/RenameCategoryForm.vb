@@ -5,7 +5,10 @@ Option Explicit On
 Public Class RenameCategoryForm
 
     Private ProjectPath As String
-    Private categoryId As Integer
+    ''' <summary>
+    ''' The category renamed; after a merge, the category merged into.
+    ''' </summary>
+    Friend categoryId As Integer
 
     ''' <summary>
     ''' Call this before showing the dialog. OK acts on this path and id, and the new name starts as
@@ -65,6 +68,7 @@ Public Class RenameCategoryForm
             Next
             ' delete the category - the codes will stay .... 
             DB.DeleteCategory(ProjectPath, categoryId)
+            categoryId = ExistingCategoryId
         End If
     End Sub
 

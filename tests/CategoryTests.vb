@@ -50,8 +50,11 @@ Public Class CategoryTests
                              NameBox.Text = "outside"
                              Modal.FindButton(f, "OK").PerformClick()
                              Assert.Equal("Category ""outside"" already exists.", Message.Text)
-                             NameBox.Text = "Feelings"
-                             Modal.FindButton(f, "OK").PerformClick()
+                             ' The dialog stays open with its message for another name.
+                             Modal.Answer(Function(g) g Is f, Sub(g)
+                                                                  NameBox.Text = "Feelings"
+                                                                  Modal.FindButton(g, "OK").PerformClick()
+                                                              End Sub)
                          End Sub)
             Manage.NewCategoryButton.PerformClick()
             Assert.Equal({"Feelings", "Outside"}, Items(Manage.CategoriesListBox))
@@ -78,8 +81,11 @@ Public Class CategoryTests
             Manage.RenameCategoryButton.PerformClick()
             Assert.Equal({"Outside"}, Items(Manage.CategoriesListBox))
             Assert.Equal("Outside", Projects.Grid(Main).Rows(0).Cells(5).Value)
+            Assert.Equal("Outside", Manage.CategoriesListBox.SelectedItem)
+            Pick(Manage.CodesNotInCatListBox, "Nature")
+            Manage.AddCodeToCategoryButton.PerformClick()
+            Assert.Equal({"Garden", "Nature"}, Items(Manage.CodesInCatListBox))
 
-            Pick(Manage.CategoriesListBox, "Outside")
             Modal.Click("Yes")
             Manage.DeleteCategoryButton.PerformClick()
             Assert.Empty(Items(Manage.CategoriesListBox))

@@ -37,9 +37,10 @@ Partial Public Class MainForm
         ' Check if a project has been dragged onto icon
         If Environment.GetCommandLineArgs.Length() > 1 Then
             OpenProject(Environment.GetCommandLineArgs(1))
-        Else
-            ' With no project loaded, every command that needs one is disabled below. New, Open
-            ' and Help stay available.
+        End If
+        If CurrentProject Is Nothing Then
+            ' With no project loaded, none given or the one given not opened, every command that
+            ' needs one is disabled below. New, Open and Help stay available.
             ShowNoDocument()
             CopyProjectBackupToolStripMenuItem.Enabled = False
             ImportTextfileToolStripMenuItem.Enabled = False

@@ -198,6 +198,8 @@ Partial Public Class MainForm
         Overwrite = True
 
         ' This overwrites an existing backup file. It copies the project file as it is on disk.
+        ' The project's own file is refused as on Windows: Mono's File.Copy would empty it first.
+        If IO.Path.GetFullPath(NewProjectPath) = IO.Path.GetFullPath(CurrentProject.ProjectPath) Then Throw New IO.IOException("Sharing violation on path " & NewProjectPath)
         System.IO.File.Copy(CurrentProject.ProjectPath, NewProjectPath, Overwrite)
 
     End Sub

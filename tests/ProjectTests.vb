@@ -66,7 +66,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub CopyProjectCopiesTheFile()
+    Public Sub CopyProjectCopiesTheFileButNotOntoTheProjectsOwn()
         Dim Path As String = Projects.NewProject()
         Dim Backup As String = IO.Path.Combine(Projects.Folder(), "Backup.opc")
         Using Main As New MainForm
@@ -78,6 +78,16 @@ Public Class ProjectTests
             Modal.Click("OK")
             Main.CopyProjectBackupToolStripMenuItem.PerformClick()
             Assert.Equal(File.ReadAllBytes(Path), File.ReadAllBytes(Backup))
+            Dim Message As String = Nothing
+            Projects.AnswerFileDialog(Path, "Save")
+            Modal.Click("OK")
+            Modal.Answer(Function(f) f.Text = "Cannot copy file", Sub(f)
+                                                                      Message = Modal.AllText(f)
+                                                                      Modal.FindButton(f, "OK").PerformClick()
+                                                                  End Sub)
+            Main.CopyProjectBackupToolStripMenuItem.PerformClick()
+            Assert.Contains("Error copying file: ", Message)
+            Assert.Equal(File.ReadAllBytes(Backup), File.ReadAllBytes(Path))
         End Using
     End Sub
 

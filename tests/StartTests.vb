@@ -14,6 +14,38 @@ Public Class StartTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The main window reads its start argument from the command line, so this test runs again in
+    ''' a test program started with a file that is not a project.
+    ''' </summary>
+    <Fact>
+    Public Sub StartWithAFileThatIsNotAProjectIsAsStartWithNoProject()
+        If Environment.GetCommandLineArgs().Length = 1 Then
+            Dim NotAProject As String = Path.Combine(Projects.Folder(), "notes.opc")
+            File.WriteAllText(NotAProject, "just some text")
+            Dim Start As New ProcessStartInfo(Reflection.Assembly.GetExecutingAssembly().Location, """" & NotAProject & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Start.EnvironmentVariables("TESTS") = "StartTests.StartWithAFileThatIsNotAProject"
+            Dim Program As Process = Process.Start(Start)
+            Dim Output As String = Program.StandardOutput.ReadToEnd()
+            Program.WaitForExit()
+            Assert.True(Output.Contains("1 passed, 0 failed"), Output)
+            Return
+        End If
+        Dim Message As String = Nothing
+        Modal.Answer(Function(f) f.Text = "Cannot open file", Sub(f)
+                                                                  Message = Modal.AllText(f)
+                                                                  Modal.FindButton(f, "OK").PerformClick()
+                                                              End Sub)
+        Using Main As New MainForm
+            Main.Show()
+            Assert.Contains("Not an OpenCode file.", Message)
+            Assert.Equal("Ready to Open project or create New project.", Main.ToolStripStatusLabel1.Text)
+            Assert.False(Main.CopyProjectBackupToolStripMenuItem.Enabled)
+            Assert.False(Main.ImportTextfileToolStripMenuItem.Enabled)
+            Assert.True(Main.OpenProjectToolStripMenuItem.Enabled)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AboutShowsProductAndTextWithPlaceholdersReplaced()
         Using Main As New MainForm

@@ -100,7 +100,7 @@ Public Class CategoryListForm
         Try
             ' Prints only on OK. Printer errors are shown in a message box and not rethrown.
             If dialogWin.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                PrintDocument.Print()
+                PrintingHelper.Print(PrintDocument)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

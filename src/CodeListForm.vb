@@ -233,7 +233,7 @@ Public Class CodeListForm
         frmPrint.Document = pd
         Try
             If frmPrint.ShowDialog() = DialogResult.OK Then
-                pd.Print()
+                PrintingHelper.Print(pd)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

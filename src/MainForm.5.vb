@@ -239,6 +239,9 @@ Partial Public Class MainForm
         Dim SingleTextPrintDocument As SingleTextPrintDocument
         Dim Title As String, Description As String, HeaderText As String
         ' ------------------------
+        ' A new preview dialog each time: Mono's keeps the page shown last, which the new document
+        ' may not have.
+        PrintPreviewDialog1 = New PrintPreviewDialog
         With PrintPreviewDialog1
             ' AutoZoom is turned off so that Zoom 1 shows the page at full size instead of fitting
             ' it to the window.
@@ -267,7 +270,7 @@ Partial Public Class MainForm
         PrintDocumentDialog.InitPrintColumns(PrintColumns)
 
         PrintDocumentDialog.ShowDialog()
-        ' Cancel leaves the preview dialog and its previous document untouched.
+        ' Cancel shows no preview.
         If PrintDocumentDialog.DialogResult = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
         End If
@@ -382,11 +385,11 @@ Partial Public Class MainForm
                 ' The same radio buttons that chose which document to build pick the one to print,
                 ' so the object printed here is the one created above.
                 If PrintDocumentDialog.MemosRadioButton.Checked Then
-                    MemoPrintDocument.Print()
+                    PrintingHelper.Print(MemoPrintDocument)
                 ElseIf PrintDocumentDialog.DocumentRadioButton.Checked Then
-                    TablePrintDocument.Print()
+                    PrintingHelper.Print(TablePrintDocument)
                 ElseIf PrintDocumentDialog.DescriptionRadioButton.Checked Then
-                    SingleTextPrintDocument.Print()
+                    PrintingHelper.Print(SingleTextPrintDocument)
                 End If
             End If
         Catch ex As Exception

@@ -48,7 +48,21 @@ Public Class TablePrintDocument
   End Sub
 
 
+  ''' <summary>
+  ''' For a page range, the pages before FromPage are first laid out with nothing drawn, so that
+  ''' their rows are consumed and the first page printed is FromPage.
+  ''' </summary>
   Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
+    Dim State As Drawing2D.GraphicsState = e.Graphics.Save()
+    e.Graphics.SetClip(RectangleF.Empty)
+    While Me.PrinterSettings.PrintRange = PrintRange.SomePages AndAlso PrintPageNo + 1 < Me.PrinterSettings.FromPage AndAlso PrintLine <= Me.DataTable.Rows.Count - 1
+      PrintPage(e)
+    End While
+    e.Graphics.Restore(State)
+    PrintPage(e)
+  End Sub
+
+  Private Sub PrintPage(ByVal e As PrintPageEventArgs)
     Dim g As Graphics = e.Graphics
 
     Dim PrintLinesPerPage As Single = 0.0!
@@ -118,17 +132,6 @@ Public Class TablePrintDocument
       TextStartYpos += (strLinesFilled + 1) * boldfont.GetHeight(g)
     End If
 
-    Dim fromPageNo As Integer
-
-    ' When the range starts beyond the next page, this first call loops up to FromPage so that the
-    ' rows of earlier pages are consumed.
-    If Me.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages AndAlso (PrintPageNo + 1) < Me.PrinterSettings.FromPage Then
-      fromPageNo = Me.PrinterSettings.FromPage
-    Else
-      fromPageNo = PrintPageNo
-    End If
-
-    For PageNo As Integer = PrintPageNo To fromPageNo
       Dim ColumnRightFormat As New StringFormat
       ColumnRightFormat.Alignment = System.Drawing.StringAlignment.Far
 
@@ -206,11 +209,10 @@ Public Class TablePrintDocument
         PrintLine += 1
 
       End While
-    Next
 
-    ' For a page range, whether more pages follow depends only on ToPage, not on the rows left.
+    ' A page range ends at ToPage or at the last row, whichever comes first.
     If Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages Then
-      e.HasMorePages = PrintPageNo + 1 <= Me.PrinterSettings.ToPage
+      e.HasMorePages = PrintPageNo + 1 <= Me.PrinterSettings.ToPage AndAlso PrintLine <= (Me.DataTable.Rows.Count - 1)
     Else
       e.HasMorePages = PrintLine <= (Me.DataTable.Rows.Count - 1)
     End If
@@ -247,6 +249,40 @@ Public Class TablePrintDocument
 
   End Sub
 #End Region
+
+End Class
+
+''' <summary>
+''' Prints a print document as pictures of the pages it draws for a preview. On a printer page,
+''' Mono places text in points while lines and pictures follow the page unit; a preview draws both
+''' right. The document itself still decides which pages a range or selection gives.
+''' </summary>
+Public Class PrintingHelper
+
+  Public Shared Sub Print(ByVal Document As PrintDocument)
+    Dim Controller As PrintController = Document.PrintController
+    Dim Preview As New PreviewPrintController
+    Document.PrintController = Preview
+    Try
+      Document.Print()
+    Finally
+      Document.PrintController = Controller
+    End Try
+    Dim Pages As PreviewPageInfo() = Preview.GetPreviewPageInfo()
+    Dim PageIndex As Integer = 0
+    Using Printer As New PrintDocument
+      Printer.DocumentName = Document.DocumentName
+      Printer.PrinterSettings = CType(Document.PrinterSettings.Clone(), PrinterSettings)
+      Printer.PrinterSettings.PrintRange = PrintRange.AllPages
+      Printer.DefaultPageSettings = CType(Document.DefaultPageSettings.Clone(), PageSettings)
+      AddHandler Printer.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                      e.Graphics.DrawImage(Pages(PageIndex).Image, e.PageBounds)
+                                      PageIndex += 1
+                                      e.HasMorePages = PageIndex < Pages.Length
+                                    End Sub
+      Printer.Print()
+    End Using
+  End Sub
 
 End Class
 

@@ -162,7 +162,7 @@ Public Class SeachByCategoryForm
 
         Try
             If PrintDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                PD.Print()
+                PrintingHelper.Print(PD)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -274,7 +274,7 @@ Public Class SearchByCodeForm
         PrintDialog.Document = PD
         Try
             If PrintDialog.ShowDialog = DialogResult.OK Then
-                PD.Print()
+                PrintingHelper.Print(PD)
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)

@@ -10,6 +10,17 @@ Public Class PrintTests
         Return Controller.GetPreviewPageInfo().Length
     End Function
 
+    ''' <summary>The picture of one page that a preview draws, as PNG.</summary>
+    Private Shared Function Picture(ByVal Document As PrintDocument, ByVal Page As Integer) As Byte()
+        Dim Controller As New PreviewPrintController
+        Document.PrintController = Controller
+        Document.Print()
+        Using Stream As New MemoryStream
+            Controller.GetPreviewPageInfo()(Page).Image.Save(Stream, Imaging.ImageFormat.Png)
+            Return Stream.ToArray()
+        End Using
+    End Function
+
     ''' <summary>The opened project with a second document "Long" of 150 lines, some coded and with a memo, shown.</summary>
     Private Shared Function Long150(ByVal Project As Opened) As MainForm
         Dim Path As String = Project.Path
@@ -113,11 +124,17 @@ Public Class PrintTests
                          End Sub)
             Main.PrintToolStripButton.PerformClick()
             Assert.True(SelectionOffered)
+            Dim Printed As String = ""
             For Wait As Integer = 1 To 60
-                If Directory.Exists(Folder) AndAlso Directory.GetFiles(Folder, "*.pdf").Length > Before Then Exit For
+                If Directory.Exists(Folder) AndAlso Directory.GetFiles(Folder, "*.pdf").Length > Before Then
+                    Printed = File.ReadAllText(Directory.GetFiles(Folder, "*.pdf").OrderBy(Function(f) File.GetLastWriteTime(f)).Last(), Text.Encoding.GetEncoding(28591))
+                    If Printed.Contains("%%EOF") Then Exit For
+                End If
                 Threading.Thread.Sleep(500)
             Next
-            Assert.True(Directory.GetFiles(Folder, "*.pdf").Length > Before)
+            ' Every page the preview draws is a printed page, as a picture.
+            Assert.Equal(Pages(Main.PrintDialog1.Document), Text.RegularExpressions.Regex.Matches(Printed, "/Type\s*/Page[^s]").Count)
+            Assert.Contains("/Image", Printed)
         End Using
     End Sub
 
@@ -173,10 +190,19 @@ Public Class PrintTests
             Dim Columns As New PrintColumns
             Columns.Add(New PrintColumn("Text"))
             Dim Document As New TablePrintDocument("P", "T", Main.CurrentProject.CurrentDocument.Lines, Projects.Grid(Main), Columns)
+            Dim AllPages As Integer = Pages(Document)
+            Dim Page2 As Byte() = Picture(Document, 1)
             Document.PrinterSettings.PrintRange = PrintRange.SomePages
             Document.PrinterSettings.FromPage = 1
             Document.PrinterSettings.ToPage = 2
             Assert.Equal(2, Pages(Document))
+            Document.PrinterSettings.FromPage = 2
+            Document.PrinterSettings.ToPage = 2
+            Assert.Equal(Page2, Picture(Document, 0))
+            Assert.Equal(1, Pages(Document))
+            Document.PrinterSettings.FromPage = 1
+            Document.PrinterSettings.ToPage = AllPages + 3
+            Assert.Equal(AllPages, Pages(Document))
             Projects.SelectRows(Main, 0, 1, 149)
             Document.PrinterSettings.PrintRange = PrintRange.Selection
             Assert.Equal(1, Pages(Document))

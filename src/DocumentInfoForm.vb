@@ -45,6 +45,8 @@ Partial Public Class DocumentInfoForm
         DocInfoTextBox.Text &= "Number of lines: " & NumLines & ". Number of lines not blank: " & NumNotBlank & "." & Environment.NewLine
         DocInfoTextBox.Text &= "Number of coded lines: " & NumCoded & ". Number of distinct codes used: " & NumCodes & "."
         DocCommentsTextBox.Text = DocComments
+        ' Setting the text marks it as edited; only the user's own edits are saved.
+        CommentsDirty = False
         DocCommentsTextBox.SelectionStart = 0
         DocCommentsTextBox.SelectionLength = 0
         DocCommentsTextBox.Enabled = True

@@ -222,7 +222,8 @@ Public Class ManageCategoriesForm
 
     Private Sub MainForm_CodeChange() Handles MainForm.CodeChange
         ' Codes changed in MainForm, so both lists are reloaded for CurrentCategoryId and nothing
-        ' is selected.
+        ' is selected. With no category selected the lists stay empty.
+        If CurrentCategoryId = -1 Then Exit Sub
         ShowCodesInCategory(Nothing)
         ShowCodesNotInCategory(Nothing)
     End Sub

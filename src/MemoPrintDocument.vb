@@ -53,13 +53,17 @@ Public Class MemoPrintDocument
     Dim SingleUseBrush As New SolidBrush(Color.Black)
     Dim boldfont As New Font("Arial", 12, FontStyle.Bold, GraphicsUnit.Point)
 
-    ' This file has no Option Strict, so the quotient is rounded to the nearest Integer. Example:
-    ' 900 / 15.3 = 58.8 becomes 59.
-    PrintLinesPerPage = (e.MarginBounds.Height) / font.GetHeight(g)
+    ' The quotient is floored, so a partial line is never started. Example: 900 / 15.3 = 58.8
+    ' gives 58.
+    PrintLinesPerPage = Math.Floor((e.MarginBounds.Height) / font.GetHeight(g))
 
     TextStartYpos = TopYpos
     PrintLineNo = 0
     myPrintPage = myPrintPage + 1
+    ' A page before FromPage is laid out with nothing drawn, and the next page follows on the same
+    ' sheet, so the first page printed is FromPage.
+    Dim Skip As Boolean = Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages AndAlso myPrintPage < Me.PrinterSettings.FromPage
+    If Skip Then g.SetClip(RectangleF.Empty)
 
     PrintRectangle = New RectangleF(HeaderWidth, TopYpos, e.MarginBounds.Width, e.MarginBounds.Height)
 
@@ -108,7 +112,7 @@ Public Class MemoPrintDocument
         ' A cut between two letters moves back to just after the last space. Example: "the cat"
         ' with six characters fitting prints "the " and resumes at "cat". With no space before the
         ' cut, the word is split.
-        If Char.IsLetter(Centerfile, StrCharsFitted - 1) AndAlso Char.IsLetter(Centerfile, StrCharsFitted) Then
+        If StrCharsFitted > 0 AndAlso Char.IsLetter(Centerfile, StrCharsFitted - 1) AndAlso Char.IsLetter(Centerfile, StrCharsFitted) Then
           For backup As Integer = StrCharsFitted - 1 To 0 Step -1
             If Centerfile.Substring(backup, 1) = Chr(32) Then
               StrCharsFitted = backup + 1
@@ -129,8 +133,9 @@ Public Class MemoPrintDocument
       e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle)
 
 
-      ' A memo left unfinished ends the page. With a page range, printing stops after ToPage.
-      If Me.CurrentMemoCharPos > 0 Then
+      ' A memo left unfinished ends the page, as does one with no room left to start on it. With a
+      ' page range, printing stops after ToPage.
+      If Me.CurrentMemoCharPos > 0 OrElse (StrCharsFitted = 0 AndAlso memo.Text.Length > 0) Then
 
         If Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages Then
           e.HasMorePages = myPrintPage < Me.PrinterSettings.ToPage
@@ -140,6 +145,10 @@ Public Class MemoPrintDocument
 
         SingleUseBrush.Dispose()
         pendown.Dispose()
+        If Skip Then
+          g.ResetClip()
+          OnPrintPage(e)
+        End If
         Exit Sub
       Else
         ' The memo is done, so the next one continues on this page.

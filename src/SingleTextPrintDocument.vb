@@ -62,6 +62,10 @@ Public Class SingleTextPrintDocument
 
     PrintLineNo = 0
     PrintPageNo += 1
+    ' A page before FromPage is laid out with nothing drawn, and the next page follows on the same
+    ' sheet, so the first page printed is FromPage.
+    Dim Skip As Boolean = Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages AndAlso PrintPageNo < Me.PrinterSettings.FromPage
+    If Skip Then g.SetClip(RectangleF.Empty)
     TextYpos = TopYpos
 
     Dim HeadingFont As New System.Drawing.Font(font, System.Drawing.FontStyle.Italic)
@@ -135,6 +139,10 @@ Public Class SingleTextPrintDocument
       End If
 
       SingleUseBrush.Dispose()
+      If Skip Then
+        g.ResetClip()
+        OnPrintPage(e)
+      End If
       Return
     End If
     e.HasMorePages = False

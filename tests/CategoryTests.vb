@@ -91,6 +91,11 @@ Public Class CategoryTests
             Assert.Empty(Items(Manage.CategoriesListBox))
             Assert.Equal("", Projects.Grid(Main).Rows(0).Cells(5).Value)
             Assert.Equal("", List.ResultDGV.Rows(0).Cells(3).Value)
+            ' With no category selected, a code change in the main window fills neither list.
+            Projects.SelectRows(Main, 2)
+            Main.CodeToolStripComboBox.Text = "Nature"
+            Main.AddCodeToolStripButton.PerformClick()
+            Assert.Empty(Items(Manage.CodesNotInCatListBox))
             List.Dispose()
             Manage.Dispose()
         End Using

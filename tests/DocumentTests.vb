@@ -147,6 +147,12 @@ Public Class DocumentTests
             Info.DocInfoTextBox.Focus()
             Application.DoEvents()
             Assert.Equal("Talk in May", DB.GetDocumentDescrption(Path, Id))
+            ' Shown again and left unedited, it writes nothing when another window is activated.
+            DB.UpdateDocumentComments(Path, Id, "Talk in June")
+            Main.DocumentInformationToolStripMenuItem.PerformClick()
+            DB.UpdateDocumentComments(Path, Id, "Talk in July")
+            Projects.Run(Info, "OnDeactivate", EventArgs.Empty)
+            Assert.Equal("Talk in July", DB.GetDocumentDescrption(Path, Id))
             Info.Dispose()
         End Using
     End Sub

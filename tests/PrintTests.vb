@@ -206,6 +206,18 @@ Public Class PrintTests
             Projects.SelectRows(Main, 0, 1, 149)
             Document.PrinterSettings.PrintRange = PrintRange.Selection
             Assert.Equal(1, Pages(Document))
+            ' Memos and a description also start at the From page.
+            Dim LongText As String = String.Join(" ", Enumerable.Repeat("A memo that goes on and on.", 600))
+            Dim Memos As New MemoList
+            Memos.Add(New Memo(1, "Long memo", LongText))
+            For Each Other As PrintDocument In {New MemoPrintDocument("P", "M", Memos), New SingleTextPrintDocument("P", "D", LongText)}
+                Page2 = Picture(Other, 1)
+                Other.PrinterSettings.PrintRange = PrintRange.SomePages
+                Other.PrinterSettings.FromPage = 2
+                Other.PrinterSettings.ToPage = 2
+                Assert.Equal(1, Pages(Other))
+                Assert.Equal(Page2, Picture(Other, 0))
+            Next
         End Using
     End Sub
 
@@ -217,6 +229,9 @@ Public Class PrintTests
         Assert.True(Pages(New MemoPrintDocument("P", "Memos", Memos)) >= 2)
         Memos.RemoveAt(0)
         Assert.Equal(1, Pages(New MemoPrintDocument("P", "Memos", Memos)))
+        ' A memo that finds the page full starts on the next one.
+        Memos.Insert(0, New Memo(3, "Lines", String.Join(vbCrLf, Enumerable.Repeat("x", 60))))
+        Assert.Equal(2, Pages(New MemoPrintDocument("P", "Memos", Memos)))
     End Sub
 
 End Class

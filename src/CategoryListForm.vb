@@ -88,6 +88,7 @@ Public Class CategoryListForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        DialogWin.Dispose()
     End Sub
     Private Sub PrintToolStripButton_Click(sender As Object, e As EventArgs) Handles PrintToolStripButton.Click
         Dim PrintDocument As TablePrintDocument

@@ -223,6 +223,8 @@ Public Class CodeListForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        frmPrintPreview.Dispose()
+        pd.Dispose()
 
     End Sub
 
@@ -238,6 +240,8 @@ Public Class CodeListForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        frmPrint.Dispose()
+        pd.Dispose()
     End Sub
 
     Private Function CreatePrintDocument() As TablePrintDocument

@@ -766,7 +766,7 @@ Public Class DB
         ' Created is the time of the import, not the date of the source file.
         DatabaseCommand.Parameters.Add("@Created", OleDbType.Date).Value = Now()
         DatabaseCommand.Parameters.Add("@CreatedFromFile", OleDbType.VarWChar).Value = CreatedFromFile
-        DatabaseCommand.Parameters.Add("@Comments", OleDbType.Char).Value = Comments
+        DatabaseCommand.Parameters.Add("@Comments", OleDbType.VarWChar).Value = Comments
         Try
             DatabaseCommand.ExecuteNonQuery()
         Catch ex As Exception

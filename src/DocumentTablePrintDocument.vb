@@ -76,7 +76,7 @@ Public Class DocumentTablePrintDocument
 
 
     If Me.PrinterSettings.PrintRange = PrintRange.SomePages AndAlso (PrintPageNo + 1) < Me.PrinterSettings.FromPage Then
-      fromPageNo = Me.PrinterSettings.FromPage
+      fromPageNo = Me.PrinterSettings.FromPage - 1
     Else
       fromPageNo = PrintPageNo
     End If
@@ -146,9 +146,9 @@ Public Class DocumentTablePrintDocument
               pc = Me.PrintColumns(track)
               If pc.Align = PrintColumn.Alignment.Right Then
 
-                g.DrawString(CStr(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos + pc.Width, TextStartYpos, AlignRightFormat)
+                g.DrawString(Convert.ToString(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos + pc.Width, TextStartYpos, AlignRightFormat)
               Else
-                g.DrawString(CStr(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos, TextStartYpos, New StringFormat)
+                g.DrawString(Convert.ToString(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos, TextStartYpos, New StringFormat)
               End If
 
             Next
@@ -163,9 +163,9 @@ Public Class DocumentTablePrintDocument
 
       Next
 
-    ' For a page range, whether more pages follow depends only on ToPage.
+    ' A page range ends at ToPage or at the last row, whichever comes first.
     If Me.PrinterSettings.PrintRange = Printing.PrintRange.SomePages Then
-      e.HasMorePages = PrintPageNo + 1 <= Me.PrinterSettings.ToPage
+      e.HasMorePages = PrintPageNo + 1 <= Me.PrinterSettings.ToPage AndAlso PrintLine <= (Me.CurrentProject.CurrentDocument.NumberOfRows - 1)
     Else
       e.HasMorePages = PrintLine <= (Me.CurrentProject.CurrentDocument.NumberOfRows - 1)
     End If
@@ -187,7 +187,7 @@ Public Class DocumentTablePrintDocument
     Next
     For Each dr In table.Rows
       For Each pc In PrintColumns
-        pc.Width = Math.Max(pc.Width, g.MeasureString(CStr(dr.Item(pc.Name)), p).Width)
+        pc.Width = Math.Max(pc.Width, g.MeasureString(Convert.ToString(dr.Item(pc.Name)), p).Width)
       Next
 
     Next

@@ -84,6 +84,7 @@ Partial Public Class MainForm
                 frmProgress.Close()
                 Me.Cursor = PreviousCursor
             Catch ex As Exception
+                frmProgress.Close()
                 Me.Cursor = PreviousCursor
                 MessageBox.Show(ex.Message, "Cannot convert file", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub

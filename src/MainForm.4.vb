@@ -117,9 +117,9 @@ Partial Public Class MainForm
         Dim CurrentLineId As Integer
         Dim RowIndex As Integer
         InitMemoPopUp()
-        CurrentLineNo = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(1).Value)
-        CurrentLineId = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(0).Value)
-        Me.MemoPopUpForm.LoadComment(CurrentProject.ProjectPath, CurrentLineNo, CurrentLineId, CommentId)
+        CurrentLineNo = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(0).Value)
+        CurrentLineId = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(1).Value)
+        Me.MemoPopUpForm.LoadComment(CurrentProject.ProjectPath, CurrentLineId, CurrentLineNo, CommentId)
         'a memo Name change event will be received by the mainform (MemoPopUpForm_CommentNameChange)
         Me.MemoPopUpForm.Show()
     End Sub
@@ -128,12 +128,7 @@ Partial Public Class MainForm
         InitMemoPopUp()
         Dim CurrentLineSelected As Boolean  'When no selection, selection is the current line
         CurrentLineSelected = Me.Selection.Contains(Me.DocumentDGV.ClickedLineNo)
-        If Not CurrentLineSelected Then
-            Me.MemoPopUpForm.NewComment(CurrentProject.ProjectPath, Me.DocumentDGV.ClickedLineNo, _
-                CInt(CurrentDocument.Rows(Me.DocumentDGV.ClickedCell.RowIndex)(0)))
-        Else
-            Me.MemoPopUpForm.NewComment(CurrentProject.ProjectPath, Me.Selection)
-        End If
+        Me.MemoPopUpForm.NewComment(CurrentProject.ProjectPath, Me.Selection)
         'a memo Name change event will be received by the mainform (MemoPopUpForm_CommentNameChange)
         Me.MemoPopUpForm.Show()
     End Sub
@@ -183,16 +178,13 @@ Partial Public Class MainForm
         Dim CommentId As Integer = GetCommentIDByName(CurrentProject.ProjectPath, CommentName)
         Dim CurrentSelectionIndex As Integer
         Dim CurrentLineId As Integer
-        ' A clicked line outside the selection is the only line acted on, as the menu names it.
-        If Not Me.Selection.Contains(Me.DocumentDGV.ClickedLineNo) Then
-            DeleteCommentFromDocLine(CurrentProject.ProjectPath, CInt(CurrentDocument.Rows(Me.DocumentDGV.ClickedCell.RowIndex)(0)), CommentId)
-        Else
-            For CurrentSelectionIndex = 0 To Me.Selection.Count - 1
-                For CurrentLineId = Me.Selection(CurrentSelectionIndex).StartId To Me.Selection(CurrentSelectionIndex).EndId
-                    DeleteCommentFromDocLine(CurrentProject.ProjectPath, CurrentLineId, CommentId)
-                Next CurrentLineId
-            Next CurrentSelectionIndex
-        End If
+        ' This always acts on every line of every selection range. It does not check whether the
+        ' clicked line is inside the selection.
+        For CurrentSelectionIndex = 0 To Me.Selection.Count - 1
+            For CurrentLineId = Me.Selection(CurrentSelectionIndex).StartId To Me.Selection(CurrentSelectionIndex).EndId
+                DeleteCommentFromDocLine(CurrentProject.ProjectPath, CurrentLineId, CommentId)
+            Next CurrentLineId
+        Next CurrentSelectionIndex
         CurrentProject.CurrentDocument.UpdateDocumentComments()
         Dim RowIndex As Integer
         For RowIndex = 0 To Me.DocumentDGV.Rows.Count - 1

@@ -201,6 +201,7 @@ Partial Public Class MainForm
         form.SetProject(CurrentProject.ProjectPath)
         ' Modal: the main window waits until the form is closed.
         form.ShowDialog()
+        form.Dispose()
     End Sub
 
     ' The CategoryListForm is showed from the Document menu.
@@ -209,12 +210,14 @@ Partial Public Class MainForm
         Dim form As New CategoryListForm()
         form.SetProject(CurrentProject.ProjectPath)
         form.ShowDialog()
+        form.Dispose()
     End Sub
 
     Public Sub OpenSearchByCategory()
         Dim form As New SeachByCategoryForm()
         form.SetProject(CurrentProject.ProjectPath)
         form.ShowDialog()
+        form.Dispose()
     End Sub
 #End Region
 

@@ -12,6 +12,7 @@ Public Class NewCategoryForm
 
     Private Sub NewcategoryTextBox_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles NewCategoryTextBox.Validating
         Dim ErrMsg As String = ""
+        ErrorMessageLabel.Text = ""
         If Category.CategoryNotOK(NewCategoryTextBox.Text, ErrMsg) Then
             ErrorMessageLabel.Text = ErrMsg
             ' Keeps focus in the box; Cancel skips this check because its CausesValidation is

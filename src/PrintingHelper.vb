@@ -196,9 +196,9 @@ Public Class TablePrintDocument
             PrintRectangle = New RectangleF(pc.Pos, RowYpos, pc.Width, font.GetHeight(g))
             If pc.Pos > 0 Then
               If pc.Align = PrintColumn.Alignment.Right Then
-                g.DrawString(CStr(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos + pc.Width, RowYpos, ColumnRightFormat)
+                g.DrawString(Convert.ToString(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, pc.Pos + pc.Width, RowYpos, ColumnRightFormat)
               Else
-                g.DrawString(CStr(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, PrintRectangle)
+                g.DrawString(Convert.ToString(Me.DataTable.Rows(Me.PrintLine).Item(pc.Name)), font, SingleUseBrush, PrintRectangle)
               End If
             End If
           Next
@@ -242,7 +242,7 @@ Public Class TablePrintDocument
     Next
     For Each dr In table.Rows
       For Each pc In PrintColumns
-        pc.Width = Math.Max(pc.Width, g.MeasureString(CStr(dr.Item(pc.Name)), p).Width)
+        pc.Width = Math.Max(pc.Width, g.MeasureString(Convert.ToString(dr.Item(pc.Name)), p).Width)
       Next
 
     Next

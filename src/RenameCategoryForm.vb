@@ -24,6 +24,7 @@ Public Class RenameCategoryForm
     Private Sub NewcategoryTextBox_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles NewcategoryTextBox.Validating
         ' Cancelling keeps focus in the box. The Cancel button skips validation, so the dialog can
         ' still be left.
+        ErrorMessageLabel.Text = ""
         If NewcategoryTextBox.Text = OldCategoryTextBox.Text Then
             ErrorMessageLabel.Text = "Rename to the same name?"
             e.Cancel = True
@@ -70,6 +71,7 @@ Public Class RenameCategoryForm
             DB.DeleteCategory(ProjectPath, categoryId)
             categoryId = ExistingCategoryId
         End If
+        DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
 End Class

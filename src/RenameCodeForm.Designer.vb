@@ -81,7 +81,6 @@ Partial Class RenameCodeForm
         'OKButton
         '
         Me.OKButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.OKButton.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.OKButton.Enabled = False
         Me.OKButton.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.OKButton.Location = New System.Drawing.Point(208, 112)

@@ -93,6 +93,7 @@ Public Class RenameCodeForm
             DB.ChangeCode(Me.ProjectPath, Me.codeId, newCodeId)
             DB.DeleteCode(Me.ProjectPath, Me.codeId)
         End If
+        DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub CancButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancButton.Click

@@ -77,7 +77,6 @@ Partial Class RenameDocumentForm
         'OKButton
         '
         Me.OKButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.OKButton.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.OKButton.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.OKButton.Location = New System.Drawing.Point(96, 112)
         Me.OKButton.Name = "OKButton"

@@ -45,11 +45,12 @@ Public Class RenameDocumentForm
     End Sub
 
     ''' <summary>
-    ''' Errors from the database are shown here and not passed to the caller.
+    ''' Errors from the database are shown here, and the dialog then stays open.
     ''' </summary>
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
         Try
             DB.RenameDocument(currentProjectPath, currentDocumentId, NewNameTextBox.Text)
+            DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Rename document")
         End Try
@@ -61,6 +62,7 @@ Public Class RenameDocumentForm
     Private Sub NewNameTextBox_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles NewNameTextBox.Validating
         ' The checks that need no database run first, so the lookup only runs for a changed,
         ' non-empty name.
+        ErrorMessageLabel.Text = ""
         If NewNameTextBox.Text = CurrentNameTextBox.Text Then
             ErrorMessageLabel.Text = "Rename to the same name?"
             e.Cancel = True

@@ -42,6 +42,7 @@ Public Class SeachByCategoryForm
 
         CurrentCategoryId = -1
         ShowCategories(CurrentCategoryId)
+        Result.DataSource = Nothing
         PrintPreviewToolStripButton.Enabled = False
         PrintToolStripButton.Enabled = False
     End Sub
@@ -152,6 +153,8 @@ Public Class SeachByCategoryForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        PrintDlg.Dispose()
+        pd.Dispose()
     End Sub
 
     Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click

@@ -124,6 +124,8 @@ Public Class SearchByCodeForm
         Dim LastLineNo As Integer
         Dim Delta As TimeSpan
 
+        ' Clearing or refilling the list can raise this event with nothing selected.
+        If CodesListBox.SelectedItem Is Nothing Then Exit Sub
         ClearButton.Enabled = True
         DL = " exists ( Select * from DocLineCode where DocLineCode.DocLineID=DocLine.DocLineId AND "
 
@@ -241,6 +243,13 @@ Public Class SearchByCodeForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' A check changes only after this event, so the codes are read again once it has.
+    ''' </summary>
+    Private Sub DocumentCheckedListBox_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles DocumentCheckedListBox.ItemCheck
+        BeginInvoke(New EventHandler(AddressOf DocumentCheckedListBox_SelectedIndexChanged), sender, e)
+    End Sub
+
     Private Sub CloseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Me.Close()
     End Sub
@@ -264,6 +273,8 @@ Public Class SearchByCodeForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
+        PPD.Dispose()
+        PD.Dispose()
     End Sub
 
     Private Sub PrintToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripButton.Click

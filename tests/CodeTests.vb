@@ -223,6 +223,10 @@ Public Class CodeTests
                              Search.OperatorComboBox.SelectedItem = "OR"
                              Pick("Home")
                              Results.Add(Lines())
+                             ' Ticking a document with the selection unchanged starts over on the codes.
+                             Search.DocumentCheckedListBox.SetItemChecked(0, True)
+                             Application.DoEvents()
+                             Results.Add(Items(Search.CodesListBox.Items))
                              f.Close()
                          End Sub)
             Main.SearchByCodeToolStripMenuItem.PerformClick()
@@ -230,6 +234,7 @@ Public Class CodeTests
             Assert.Equal({"", "", "1"}, Results(1))
             Assert.Equal(Results(0), Results(2))
             Assert.Equal({"", "", "1"}, Results(3))
+            Assert.Equal({"Home", "Nature"}, Results(4))
         End Using
     End Sub
 

@@ -79,6 +79,9 @@ Public Class MemoPrintDocument
 
     Dim strCharsDrawn As Integer
     Dim AlignRightFormat As New StringFormat
+    ' Only whole lines count as fitted and are drawn, so a line cut at the foot of the page is
+    ' printed on the next one.
+    AlignRightFormat.FormatFlags = StringFormatFlags.LineLimit
 
 
     For index As Integer = Me.CurrentMemoIndex To Me.Memolist.Count - 1
@@ -130,7 +133,7 @@ Public Class MemoPrintDocument
       ' One blank line separates this memo from the next.
       PrintLineNo += strCharsDrawn + 1
 
-      e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle)
+      e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle, AlignRightFormat)
 
 
       ' A memo left unfinished ends the page, as does one with no room left to start on it. With a

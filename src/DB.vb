@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 ''' placeholder used twice needs two parameters.
 ''' </summary>
 Public Class DB
-    Private Const TEXTCOLWIDTH As Integer = 60
+    Public Const TEXTCOLWIDTH As Integer = 60
     ''' <summary>
     ''' Characters after which splitLine may break a long line: space, period, comma and
     ''' semicolon.

@@ -15,7 +15,6 @@ Partial Public Class MainForm
         Dim ExistingMemosDT As DataTable
         Dim ListMemoItemString As String
         Dim ListMemoItem As ToolStripMenuItem
-        Dim ListMemoSubItem As System.Windows.Forms.ToolStripItem
         Dim item As ToolStripItem
         Dim CurrentLineSelected As Boolean
 
@@ -50,7 +49,7 @@ Partial Public Class MainForm
         Me.DocumentContextMenuStrip.Items.Add(ListMemoItem)
 
         If Not CurrentLineSelected Then
-            NewMemoItemString = "New Memo to line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(1).Value)
+            NewMemoItemString = "New Memo to line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(DocumentDGV.LineNoColIndex).Value)
             AddMemoItem = New ToolStripMenuItem(NewMemoItemString, Nothing, AddressOf NewCommentMenuItem_Click)
             Me.DocumentContextMenuStrip.Items.Add(AddMemoItem)
         Else
@@ -60,7 +59,7 @@ Partial Public Class MainForm
         End If
 
         If Not CurrentLineSelected Then
-            NewMemoItemString = "Add Memo to line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(1).Value)
+            NewMemoItemString = "Add Memo to line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(DocumentDGV.LineNoColIndex).Value)
             ' This parent item has no click handler. Only its subitems, one per project memo, act.
             AddMemoItem = New ToolStripMenuItem(NewMemoItemString)
             Me.DocumentContextMenuStrip.Items.Add(AddMemoItem)
@@ -88,7 +87,7 @@ Partial Public Class MainForm
             RemoveMemoItemString = RemoveMemoItemString & " from selected lines"
         Else
             RemoveMemoItemString = RemoveMemoItemString & _
-            " from line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(1).Value)
+            " from line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(DocumentDGV.LineNoColIndex).Value)
         End If
 
         RemoveMemoItem = New ToolStripMenuItem(RemoveMemoItemString)
@@ -115,19 +114,16 @@ Partial Public Class MainForm
         Dim CommentId As Integer = GetCommentIDByName(CurrentProject.ProjectPath, CommentName)
         Dim CurrentLineNo As Integer
         Dim CurrentLineId As Integer
-        Dim RowIndex As Integer
         InitMemoPopUp()
-        CurrentLineNo = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(0).Value)
-        CurrentLineId = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(1).Value)
-        Me.MemoPopUpForm.LoadComment(CurrentProject.ProjectPath, CurrentLineId, CurrentLineNo, CommentId)
+        CurrentLineId = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(DocumentDGV.IdColIndex).Value)
+        CurrentLineNo = CInt(Me.DocumentDGV.Rows(Me.DocumentDGV.CurrentCell.RowIndex).Cells(DocumentDGV.LineNoColIndex).Value)
+        Me.MemoPopUpForm.LoadComment(CurrentProject.ProjectPath, CurrentLineNo, CurrentLineId, CommentId)
         'a memo Name change event will be received by the mainform (MemoPopUpForm_CommentNameChange)
         Me.MemoPopUpForm.Show()
     End Sub
 
     Private Sub NewCommentMenuItem_Click(sender As Object, e As EventArgs)
         InitMemoPopUp()
-        Dim CurrentLineSelected As Boolean  'When no selection, selection is the current line
-        CurrentLineSelected = Me.Selection.Contains(Me.DocumentDGV.ClickedLineNo)
         Me.MemoPopUpForm.NewComment(CurrentProject.ProjectPath, Me.Selection)
         'a memo Name change event will be received by the mainform (MemoPopUpForm_CommentNameChange)
         Me.MemoPopUpForm.Show()
@@ -166,7 +162,7 @@ Partial Public Class MainForm
         End If
         Dim RowIndex As Integer
         For RowIndex = 0 To Me.DocumentDGV.Rows.Count - 1
-            Me.DocumentDGV.Rows(RowIndex).Cells(3).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
+            Me.DocumentDGV.Rows(RowIndex).Cells(DocumentDGV.MemoColIndex).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
         Next RowIndex
 
     End Sub
@@ -188,7 +184,7 @@ Partial Public Class MainForm
         CurrentProject.CurrentDocument.UpdateDocumentComments()
         Dim RowIndex As Integer
         For RowIndex = 0 To Me.DocumentDGV.Rows.Count - 1
-            Me.DocumentDGV.Rows(RowIndex).Cells(3).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
+            Me.DocumentDGV.Rows(RowIndex).Cells(DocumentDGV.MemoColIndex).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
         Next
 
     End Sub
@@ -225,12 +221,8 @@ Partial Public Class MainForm
         Dim RemoveCodeItemString As String
         Dim RemoveCodeItem As ToolStripMenuItem
 
-        Dim CodesDV As DataView
         Dim CodesDS As DataSet
         Dim ExistingCodesDT As DataTable
-        Dim CodesString As String
-        Dim CodesItem As ToolStripMenuItem
-        Dim CodesSubItem As System.Windows.Forms.ToolStripItem
         Dim item As ToolStripItem
         Dim CurrentLineSelected As Boolean
 
@@ -270,7 +262,7 @@ Partial Public Class MainForm
             RemoveCodeItemString = RemoveCodeItemString & " from selected lines"
         Else
             RemoveCodeItemString = RemoveCodeItemString & _
-                " from line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(1).Value)
+                " from line " & CStr(Me.DocumentDGV.Rows(Me.DocumentDGV.ClickedCell.RowIndex).Cells(DocumentDGV.LineNoColIndex).Value)
         End If
 
         RemoveCodeItem = New ToolStripMenuItem(RemoveCodeItemString)
@@ -356,7 +348,7 @@ Partial Public Class MainForm
         CurrentProject.CurrentDocument.UpdateDocumentComments()
         Dim RowIndex As Integer
         For RowIndex = 0 To Me.DocumentDGV.Rows.Count - 1
-            Me.DocumentDGV.Rows(RowIndex).Cells(3).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
+            Me.DocumentDGV.Rows(RowIndex).Cells(DocumentDGV.MemoColIndex).Value = CStr(CurrentDocument.Rows(RowIndex)(3))
         Next
     End Sub
 
@@ -482,8 +474,8 @@ Partial Public Class MainForm
     Private Sub UpdateCodeAndCategory()
         Dim rowIndex As Integer
         For rowIndex = 0 To CurrentProject.CurrentDocument.Lines.Rows.Count - 1
-            Me.DocumentDGV.Rows(rowIndex).Cells(4).Value = CurrentProject.CurrentDocument.Lines.Rows(rowIndex)(4)
-            Me.DocumentDGV.Rows(rowIndex).Cells(5).Value = CurrentProject.CurrentDocument.Lines.Rows(rowIndex)(5)
+            Me.DocumentDGV.Rows(rowIndex).Cells(DocumentDGV.CodeColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(rowIndex)(4)
+            Me.DocumentDGV.Rows(rowIndex).Cells(DocumentDGV.CategoryColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(rowIndex)(5)
         Next
     End Sub
 
@@ -495,15 +487,15 @@ Partial Public Class MainForm
             ' writing to the project. For example, StartPos 3 to EndPos 5 refreshes rows 2, 3 and
             ' 4.
             For LineNo = Me.Selection(SelectionIndex).StartPos To Me.Selection(SelectionIndex).EndPos
-                Me.DocumentDGV.Rows(LineNo - 1).Cells(4).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(4)
-                Me.DocumentDGV.Rows(LineNo - 1).Cells(5).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(5)
+                Me.DocumentDGV.Rows(LineNo - 1).Cells(DocumentDGV.CodeColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(4)
+                Me.DocumentDGV.Rows(LineNo - 1).Cells(DocumentDGV.CategoryColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(5)
             Next
         Next
     End Sub
 
     Private Sub UpdateCodeAndCategoryForLineNo(ByVal LineNo As Integer)
-        Me.DocumentDGV.Rows(LineNo - 1).Cells(4).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(4)
-        Me.DocumentDGV.Rows(LineNo - 1).Cells(5).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(5)
+        Me.DocumentDGV.Rows(LineNo - 1).Cells(DocumentDGV.CodeColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(4)
+        Me.DocumentDGV.Rows(LineNo - 1).Cells(DocumentDGV.CategoryColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(LineNo - 1)(5)
     End Sub
 
     Private Sub AssignCodeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AssignCodeToolStripMenuItem.Click
@@ -549,8 +541,6 @@ Partial Public Class MainForm
             NewCode(CurrentProject.ProjectPath, CodeToolStripComboBox.Text)
             CodeId = GetCodeIdByName(CurrentProject.ProjectPath, CodeToolStripComboBox.Text)
         End If
-        Dim DocumentId As Integer = CurrentProject.CurrentDocument.Id
-
         AddcodeToSelection(CurrentProject.ProjectPath, CodeId, Selection)
         CurrentProject.CurrentDocument.UpdateDocumentCodes()
         CurrentProject.CurrentDocument.UpdateDocumentCategories()
@@ -568,7 +558,6 @@ Partial Public Class MainForm
 
     Private Sub RemoveCodeToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveCodeToolStripButton.Click
         Dim CodeId As Integer
-        Dim DocumentId As Integer
         Dim Duration As TimeSpan
 
         ' Index -1 means nothing is picked in the list of codes on the selected lines.
@@ -579,7 +568,6 @@ Partial Public Class MainForm
         CodeId = GetCodeIdByName(CurrentProject.ProjectPath, Code)
 
         RemoveCodeFromSelection(CurrentProject.ProjectPath, Selection.GetSQLString(), CodeId)
-        DocumentId = CurrentProject.CurrentDocument.Id
 
         CurrentProject.CurrentDocument.UpdateDocumentCodes()
         CurrentProject.CurrentDocument.UpdateDocumentCategories()

@@ -16,7 +16,6 @@ Partial Public Class MainForm
         Dim StartTime As Date
         Dim TimeLapse As TimeSpan
         Dim Index As Integer, Count As Integer
-        Dim DocumentRow As DataRow
         Dim LineText As String
         Dim LastSelectedRow As Integer
         ' ----------------------------------
@@ -62,7 +61,7 @@ Partial Public Class MainForm
         If Index >= 0 Then
             DocumentDGV.ClearSelection()
             DocumentDGV.Rows(Count).Selected = True
-            DocumentDGV.CurrentCell = DocumentDGV.Rows(Count).Cells(1)
+            DocumentDGV.CurrentCell = DocumentDGV.Rows(Count).Cells(DocumentDGV.LineNoColIndex)
         End If
         ' This runs even when nothing was found, so Selection then reflects whatever the grid
         ' still has selected.
@@ -418,14 +417,13 @@ Partial Public Class MainForm
         For i As Integer = 0 To CurrentProject.CurrentDocument.Lines.Rows.Count - 1
             ' Grid row i and table row i are matched by index, and column 5 holds the categories
             ' in both. The grid must have at least as many rows as the lines table.
-            DocumentDGV.Rows(i).Cells(5).Value = CurrentProject.CurrentDocument.Lines.Rows(i).Item(5)
+            DocumentDGV.Rows(i).Cells(DocumentDGV.CategoryColIndex).Value = CurrentProject.CurrentDocument.Lines.Rows(i).Item(5)
         Next
     End Sub
 
     ' Resize the combo boxes in the toolbar
     Private Sub MainForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Dim DefaultFormWidth As Integer
-        Dim DefaultDocumentComboBoxWidth As Integer, DefaultCodeComboBoxWidth As Integer
         Dim DeltaX As Integer
         Dim MinDocumentComboBoxWidth As Integer, MinCodeComboBoxWidth As Integer
         ' ---------------------------

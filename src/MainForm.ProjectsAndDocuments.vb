@@ -162,8 +162,6 @@ Partial Public Class MainForm
         starttime = DateTime.Now
 
         ToolStripStatusLabel1.Text = "Creating new project ..."
-		Dim FullFilename As String
-        FullFilename = Application.StartupPath & "\OpenCode.tpl"
 
 		Try
 			CopyTemplate(ProjectFilename)
@@ -486,7 +484,7 @@ Partial Public Class MainForm
                 ' counts these output lines.
                 For Each tmpline In LineArray
                     Do
-                        LineText = DB.splitLine(tmpline, 60)
+                        LineText = DB.splitLine(tmpline, DB.TEXTCOLWIDTH)
                         Rownum = Rownum + 1
                         LineList.Add(LineText)
                     Loop While Len(tmpline) <> 0
@@ -632,13 +630,13 @@ Partial Public Class MainForm
         'Clean the context menustrip
         DocumentContextMenuStrip.Items.Clear()
         If Not DocumentDGV.ClickedCell Is Nothing Then
-            ' Column 3 gives memo menus and column 4 code menus, but only when the clicked line is
-            ' part of the selection.
-            If DocumentDGV.ClickedCell.ColumnIndex = 3 And Selection.Contains(DocumentDGV.ClickedLineNo) Then
+            ' The memo column gives memo menus and the code column code menus, but only when the
+            ' clicked line is part of the selection.
+            If DocumentDGV.ClickedCell.ColumnIndex = DocumentDGV.MemoColIndex And Selection.Contains(DocumentDGV.ClickedLineNo) Then
                 CreateMemoMenus()
-            ElseIf DocumentDGV.ClickedCell.ColumnIndex = 4 And Selection.Contains(DocumentDGV.ClickedLineNo) Then
+            ElseIf DocumentDGV.ClickedCell.ColumnIndex = DocumentDGV.CodeColIndex And Selection.Contains(DocumentDGV.ClickedLineNo) Then
                 CreateCodeMenus()
-            ElseIf DocumentDGV.ClickedCell.ColumnIndex = 5 Then
+            ElseIf DocumentDGV.ClickedCell.ColumnIndex = DocumentDGV.CategoryColIndex Then
             End If
         End If
         'Add document menus when you right-click next to the document (not in DocumentTitlePanel)

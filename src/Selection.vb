@@ -118,7 +118,7 @@ Public Class Selection
 
             ' Rows with empty text are deselected, so they never join a block and they split a run
             ' into two blocks.
-            If dg.Rows(i).Selected AndAlso dg.Rows(i).Cells(2).Value = "" Then
+            If dg.Rows(i).Selected AndAlso dg.Rows(i).Cells(DocumentDGV.TextColIndex).Value = "" Then
                 dg.Rows(i).Selected = False
             End If
 
@@ -126,13 +126,13 @@ Public Class Selection
             ' and 8 give blocks 3-5 and 8-8.
             If dg.Rows(i).Selected Then
                 If startIndex = -1 Then
-                    startIndex = CInt(dg.Rows(i).Cells(1).Value)
-                    startId = CInt(dg.Rows(i).Cells(0).Value)
+                    startIndex = CInt(dg.Rows(i).Cells(DocumentDGV.LineNoColIndex).Value)
+                    startId = CInt(dg.Rows(i).Cells(DocumentDGV.IdColIndex).Value)
                     endIndex = startIndex
                     endId = startId
                 Else
-                    endIndex = CInt(dg.Rows(i).Cells(1).Value)
-                    endId = CInt(dg.Rows(i).Cells(0).Value)
+                    endIndex = CInt(dg.Rows(i).Cells(DocumentDGV.LineNoColIndex).Value)
+                    endId = CInt(dg.Rows(i).Cells(DocumentDGV.IdColIndex).Value)
                 End If
             Else
                 ' there was selection and row is not selected create block selection

@@ -127,7 +127,7 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Function GetDocumentDescrption(ByVal ProjectPath As String, ByVal DocumentId As Integer) As String
+    Public Shared Function GetDocumentDescription(ByVal ProjectPath As String, ByVal DocumentId As Integer) As String
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
              "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
@@ -138,12 +138,12 @@ Public Class DB
         DatabaseCommand.CommandType = CommandType.Text
         DatabaseCommand.Parameters.Add("@DocumentId", OleDbType.Integer).Value = DocumentId
         Dim rdr As OleDbDataReader = Nothing
-        Dim DocumentDescrption As String = ""
+        Dim DocumentDescription As String = ""
         Try
             DatabaseConnection.Open()
             rdr = DatabaseCommand.ExecuteReader
             rdr.Read()
-            DocumentDescrption = rdr.Item("Comments")
+            DocumentDescription = rdr.Item("Comments")
         Catch ex As Exception
             Throw New Exception("Can not read document description." & _
                 Environment.NewLine & ex.Message)
@@ -156,7 +156,7 @@ Public Class DB
                 DatabaseConnection.Dispose()
             End If
         End Try
-        Return DocumentDescrption
+        Return DocumentDescription
     End Function
     Public Shared Sub UpdateDocumentComments(ByVal ProjectPath As String, ByVal DocumentId As Integer, _
         ByVal Comments As String)
@@ -250,9 +250,7 @@ Public Class DB
         sqlString &= "Order by DocLineId;"
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.CommandType = CommandType.Text
-        ' The name does not matter. The value binds by position to the single ? placeholder,
-        ' and it carries the DocumentId.
-        DatabaseCommand.Parameters.Add("@DocumentName", OleDbType.Integer).Value = DocumentId
+        DatabaseCommand.Parameters.Add("@DocumentId", OleDbType.Integer).Value = DocumentId
         Dim DataAdapter As New OleDb.OleDbDataAdapter(DatabaseCommand)
         Dim ds As New DataSet()
         ' The table names Doc, code, cat and comm are the names that GetDocumentCodes,
@@ -416,9 +414,9 @@ Public Class DB
         End With
         Return ds
     End Function
-    Public Shared Function GetDocuments(ByVal CurrentProject As String) As DataSet
+    Public Shared Function GetDocuments(ByVal ProjectPath As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT DocumentId, DocumentName FROM Document"
@@ -433,9 +431,9 @@ Public Class DB
 
     End Function
 
-    Public Shared Function GetCodes(ByVal CurrentProject As String) As DataSet
+    Public Shared Function GetCodes(ByVal ProjectPath As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT CodeId, Code from Code "
@@ -450,9 +448,9 @@ Public Class DB
 
     End Function
 
-    Public Shared Function GetDomainCodes(ByVal CurrentProject As String, ByVal DocumentIdList As String) As DataSet
+    Public Shared Function GetDomainCodes(ByVal ProjectPath As String, ByVal DocumentIdList As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT CodeId, Code from Code "
@@ -510,7 +508,6 @@ Public Class DB
             ' StartId to EndId is an inclusive range of DocLineIds. Every id in between is
             ' coded, so a selection is assumed to cover consecutive ids.
             For DocLineId As Integer = Selection(i).StartId To Selection(i).EndId
-                DatabaseCommand.Parameters("@DocLineId").Value = DocLineId
                 ' Each line is inserted on its own, so one failing insert does not stop the
                 ' rest of the range.
                 Try
@@ -544,7 +541,7 @@ Public Class DB
             ' CodeCategory rows are not touched here.
             If count = 0 Then
                 DatabaseCommand.CommandText = "Delete from Code where CodeId=@CodeID "
-                count = DatabaseCommand.ExecuteNonQuery()
+                DatabaseCommand.ExecuteNonQuery()
             End If
         Catch ex As Exception
         Finally
@@ -572,7 +569,7 @@ Public Class DB
             Dim count As Integer = DatabaseCommand.ExecuteScalar
             If count = 0 Then
                 DatabaseCommand.CommandText = "Delete from Code where CodeId=@CodeID "
-                count = DatabaseCommand.ExecuteNonQuery()
+                DatabaseCommand.ExecuteNonQuery()
             End If
         Catch ex As Exception
         Finally
@@ -603,9 +600,9 @@ Public Class DB
     ''' <summary>
     ''' A failed update ends here; the caller gets no sign of whether the rename took place.
     ''' </summary>
-    Public Shared Sub RenameCode(ByVal ProjectName As String, ByVal CodeId As Integer, ByVal NewCodeName As String)
+    Public Shared Sub RenameCode(ByVal ProjectPath As String, ByVal CodeId As Integer, ByVal NewCodeName As String)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & ProjectName
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sqlString As String = "Update Code Set Code=@Code Where CodeId=@CodeId"
@@ -622,9 +619,9 @@ Public Class DB
     End Sub
 
 
-    Public Shared Sub DeleteCode(ByVal ProjectName As String, ByVal CodeId As Integer)
+    Public Shared Sub DeleteCode(ByVal ProjectPath As String, ByVal CodeId As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & ProjectName
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         ' Only the Code row is removed. DocLineCode and CodeCategory rows that refer to it are
@@ -641,9 +638,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Sub ChangeCode(ByVal ProjectName As String, ByVal CodeId As Integer, ByVal NewCodeId As Integer)
+    Public Shared Sub ChangeCode(ByVal ProjectPath As String, ByVal CodeId As Integer, ByVal NewCodeId As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & ProjectName
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         ' Moves every line marked with CodeId over to NewCodeId. The Code row of CodeId itself
@@ -689,9 +686,9 @@ Public Class DB
         Return CodeList
     End Function
 
-    Public Shared Function GetDocLineCodes(ByVal CurrentProject As String, ByVal DocLineId As Integer) As DataSet
+    Public Shared Function GetDocLineCodes(ByVal ProjectPath As String, ByVal DocLineId As Integer) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "Select Code.Code From Code "
@@ -708,9 +705,9 @@ Public Class DB
         Return ds
     End Function
 
-    Public Shared Function GetDocLineCategories(ByVal CurrentProject As String, ByVal DocLineId As Integer) As DataSet
+    Public Shared Function GetDocLineCategories(ByVal ProjectPath As String, ByVal DocLineId As Integer) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         ' DISTINCT keeps a category reached through several codes of the line from showing
@@ -725,14 +722,14 @@ Public Class DB
         DatabaseCommand.CommandType = CommandType.Text
         Dim DataAdapter As New OleDb.OleDbDataAdapter(DatabaseCommand)
         Dim ds As New DataSet()
-        DataAdapter.Fill(ds, "Codes")
+        DataAdapter.Fill(ds, "Categories")
         DatabaseConnection.Close()
         Return ds
     End Function
 
-    Public Shared Function GetSelectedCodes(ByVal CurrentProject As String, ByVal SqlSelection As String) As DataSet
+    Public Shared Function GetSelectedCodes(ByVal ProjectPath As String, ByVal SqlSelection As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         ' DISTINCT lists each code once even when it marks many of the selected lines.
@@ -781,10 +778,10 @@ Public Class DB
           "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
-        Dim sqlString As String = "Insert InTo DocLine (DocumentId, LineNo, [Text]) Values (@DocName, @LineNo, @Text)"
+        Dim sqlString As String = "Insert InTo DocLine (DocumentId, LineNo, [Text]) Values (@DocumentId, @LineNo, @Text)"
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.CommandType = CommandType.Text
-        DatabaseCommand.Parameters.Add("@DocName", OleDbType.Integer).Value = DocumentId
+        DatabaseCommand.Parameters.Add("@DocumentId", OleDbType.Integer).Value = DocumentId
         DatabaseCommand.Parameters.Add("@LineNo", OleDbType.Integer).Value = LineNo
         DatabaseCommand.Parameters.Add("@Text", OleDbType.VarWChar).Value = LineText
         Try
@@ -805,10 +802,10 @@ Public Class DB
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
 
-        Dim sqlString As String = "Insert InTo DocLine (DocumentId, LineNo, [Text]) Values (@DocName, @LineNo, @Text)"
+        Dim sqlString As String = "Insert InTo DocLine (DocumentId, LineNo, [Text]) Values (@DocumentId, @LineNo, @Text)"
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.CommandType = CommandType.Text
-        DatabaseCommand.Parameters.Add("@DocName", OleDbType.Integer).Value = DocumentId
+        DatabaseCommand.Parameters.Add("@DocumentId", OleDbType.Integer).Value = DocumentId
         DatabaseCommand.Parameters.Add("@LineNo", OleDbType.Integer)
         DatabaseCommand.Parameters.Add("@Text", OleDbType.VarWChar)
 
@@ -833,9 +830,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Sub DeleteDocument(ByVal ProjectName As String, ByVal DocumentId As Integer)
+    Public Shared Sub DeleteDocument(ByVal ProjectPath As String, ByVal DocumentId As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-              "Data Source=" & ProjectName
+              "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sqlString As String = _
@@ -972,7 +969,6 @@ Public Class DB
     End Function
 
     Public Shared Function GetTableForCodeCount(ByVal ProjectPath As String, ByVal DocIdList As String) As DataSet
-        Dim Start As Date = Date.Now
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
              "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
@@ -1006,7 +1002,6 @@ Public Class DB
         Dim ds As New DataSet()
         DataAdapter.Fill(ds, "TableForCodeCount")
         DatabaseConnection.Close()
-        Dim Elapsed As TimeSpan = Date.Now.Subtract(Start)
         Return ds
     End Function
 
@@ -1135,10 +1130,10 @@ Public Class DB
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
              "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
-        Dim sqlString As String = "SELECT CommentId From Comment where CommentName=@CommenName "
+        Dim sqlString As String = "SELECT CommentId From Comment where CommentName=@CommentName "
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.CommandType = CommandType.Text
-        DatabaseCommand.Parameters.Add("@CommenName", OleDbType.VarWChar).Value = CommentName
+        DatabaseCommand.Parameters.Add("@CommentName", OleDbType.VarWChar).Value = CommentName
 
         ' Stays 0 when no comment has this name, since a Nothing result converts to 0.
         GetCommentIDByName = 0
@@ -1186,9 +1181,7 @@ Public Class DB
         sqlString &= "Where CommentId=@CommentId "
         Dim DatabaseCommand As New OleDb.OleDbCommand(sqlString, DatabaseConnection)
         DatabaseCommand.CommandType = CommandType.Text
-        ' The parameter name differs from @Comment in the SQL. Binding is by position, so this
-        ' value goes to the first placeholder, the new Comment text.
-        DatabaseCommand.Parameters.Add("@CommentName", OleDbType.VarWChar).Value = Comment
+        DatabaseCommand.Parameters.Add("@Comment", OleDbType.VarWChar).Value = Comment
         DatabaseCommand.Parameters.Add("@CommentId", OleDbType.Integer).Value = CommentId
         Try
             DatabaseConnection.Open()
@@ -1247,7 +1240,7 @@ Public Class DB
             Dim count As Integer = DatabaseCommand.ExecuteScalar
             If count = 0 Then
                 DatabaseCommand.CommandText = "Delete from Comment where CommentId=@CommentID "
-                count = DatabaseCommand.ExecuteNonQuery()
+                DatabaseCommand.ExecuteNonQuery()
             End If
         Catch ex As Exception
         Finally
@@ -1256,9 +1249,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Function GetSelectedComments(ByVal CurrentProject As String, ByVal SqlSelection As String) As DataSet
+    Public Shared Function GetSelectedComments(ByVal ProjectPath As String, ByVal SqlSelection As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         ' DISTINCT lists each memo once. SqlSelection must be a complete condition over
@@ -1305,9 +1298,9 @@ Public Class DB
         Return CommentList
     End Function
 
-    Public Shared Function GetDocLineComments(ByVal CurrentProject As String, ByVal DocLineId As Integer) As DataSet
+    Public Shared Function GetDocLineComments(ByVal ProjectPath As String, ByVal DocLineId As Integer) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT Comment.CommentID, CommentName, Comment from DocLineComment "
@@ -1319,9 +1312,7 @@ Public Class DB
         DatabaseCommand.CommandType = CommandType.Text
         Dim DataAdapter As New OleDb.OleDbDataAdapter(DatabaseCommand)
         Dim ds As New DataSet()
-        ' The result table is named Codes even though it holds memos; callers look it up under
-        ' that name.
-        DataAdapter.Fill(ds, "Codes")
+        DataAdapter.Fill(ds, "Comments")
         DatabaseConnection.Close()
         Return ds
     End Function
@@ -1364,9 +1355,9 @@ Public Class DB
         End Try
     End Function
 
-    Public Shared Sub DeleteCategory(ByVal ProjectName As String, ByVal CategoryID As Integer)
+    Public Shared Sub DeleteCategory(ByVal ProjectPath As String, ByVal CategoryID As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & ProjectName
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         ' Only the Category row is removed. CodeCategory rows that refer to it are not touched
@@ -1385,9 +1376,9 @@ Public Class DB
     End Sub
 
 
-    Public Shared Sub RenameCategory(ByVal ProjectName As String, ByVal CategoryID As Integer, ByVal NewCategoryName As String)
+    Public Shared Sub RenameCategory(ByVal ProjectPath As String, ByVal CategoryID As Integer, ByVal NewCategoryName As String)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & ProjectName
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sqlString As String = "Update Category Set Category=@Category Where CategoryId=@CategoryId"
@@ -1403,9 +1394,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Function GetCategories(ByVal CurrentProject As String) As DataSet
+    Public Shared Function GetCategories(ByVal ProjectPath As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT CategoryId, Category from Category "
@@ -1419,9 +1410,9 @@ Public Class DB
         Return ds
     End Function
 
-    Public Shared Function GetCategoryCodes(ByVal CurrentProject As String) As DataSet
+    Public Shared Function GetCategoryCodes(ByVal ProjectPath As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT Category.Category, Code.Code "
@@ -1437,9 +1428,9 @@ Public Class DB
         DatabaseConnection.Close()
         Return ds
     End Function
-    Public Shared Function CodeExistsInCategory(ByVal CurrentProject As String, ByVal CodeId As Integer, ByVal CategoryId As Integer) As Boolean
+    Public Shared Function CodeExistsInCategory(ByVal ProjectPath As String, ByVal CodeId As Integer, ByVal CategoryId As Integer) As Boolean
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-             "Data Source=" & CurrentProject
+             "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sql As String = "Select Count(*) From CodeCategory Where CodeID= @CodeId AND CategoryId=@CategoryID"
@@ -1459,9 +1450,9 @@ Public Class DB
         Return count > 0
     End Function
 
-    Public Shared Sub AddCodeToCategory(ByVal CurrentProject As String, ByVal CodeId As Integer, ByVal CategoryId As Integer)
+    Public Shared Sub AddCodeToCategory(ByVal ProjectPath As String, ByVal CodeId As Integer, ByVal CategoryId As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-              "Data Source=" & CurrentProject
+              "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sqlString As String = "Insert into CodeCategory (CodeId, CategoryId) values (@CodeId, @CategoryID)"
@@ -1479,9 +1470,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Sub RemoveCodeFromCategory(ByVal CurrentProject As String, ByVal CodeId As Integer, ByVal CategoryId As Integer)
+    Public Shared Sub RemoveCodeFromCategory(ByVal ProjectPath As String, ByVal CodeId As Integer, ByVal CategoryId As Integer)
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         DatabaseConnection.Open()
         Dim sqlString As String = "Delete From CodeCategory Where CodeId=@CodeId and CategoryId=@CategoryID "
@@ -1499,9 +1490,9 @@ Public Class DB
         End Try
     End Sub
 
-    Public Shared Function GetCodesInCategory(ByVal CurrentProject As String, ByVal CategoryId As Integer) As DataTable
+    Public Shared Function GetCodesInCategory(ByVal ProjectPath As String, ByVal CategoryId As Integer) As DataTable
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         ' CountAnother is the number of other categories the code also belongs to. Example: a
         ' code in categories 3, 5 and 7, asked for with CategoryId 5, gives 2.
@@ -1523,9 +1514,9 @@ Public Class DB
         Return dt
     End Function
 
-    Public Shared Function GetCodesNotInCategory(ByVal CurrentProject As String, ByVal CategoryId As Integer) As DataTable
+    Public Shared Function GetCodesNotInCategory(ByVal ProjectPath As String, ByVal CategoryId As Integer) As DataTable
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
         ' Here the code is never in CategoryId, so CountAnother counts every category the code
         ' belongs to. A code with no category gives 0.
@@ -1578,9 +1569,9 @@ Public Class DB
         Return CategoryList
     End Function
 
-    Public Shared Function GetDocumentLinesWithCode(ByVal CurrentProject As String, ByVal CodeSelection As String) As DataSet
+    Public Shared Function GetDocumentLinesWithCode(ByVal ProjectPath As String, ByVal CodeSelection As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT DocLine.DocLineId, Docline.Text, Document.DocumentName, DocLine.LineNo,  '' as Codes, '' as Categories "
@@ -1597,17 +1588,17 @@ Public Class DB
         Dim dr As DataRow
         For Each dr In ds.Tables(0).Rows
             ' Add code list and category list
-            dr("Codes") = GetLineCodeList(CurrentProject, CInt(dr("DocLineId")))
-            dr("Categories") = GetLineCategoryList(CurrentProject, CInt(dr("DocLineId")))
+            dr("Codes") = GetLineCodeList(ProjectPath, CInt(dr("DocLineId")))
+            dr("Categories") = GetLineCategoryList(ProjectPath, CInt(dr("DocLineId")))
         Next
 
         DatabaseConnection.Close()
         Return ds
     End Function
 
-    Public Shared Function GetDomainLinesWithCode(ByVal CurrentProject As String, ByVal DocumentIdList As String, ByVal CodeSelection As String) As DataSet
+    Public Shared Function GetDomainLinesWithCode(ByVal ProjectPath As String, ByVal DocumentIdList As String, ByVal CodeSelection As String) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT DocLine.DocLineId, Docline.Text, Document.DocumentName, DocLine.LineNo,  '' as Codes, '' as Categories "
@@ -1624,18 +1615,17 @@ Public Class DB
         Dim dr As DataRow
         For Each dr In ds.Tables(0).Rows
             ' Add code list and category list
-            dr("Codes") = GetLineCodeList(CurrentProject, CInt(dr("DocLineId")))
-            dr("Categories") = GetLineCategoryList(CurrentProject, CInt(dr("DocLineId")))
+            dr("Codes") = GetLineCodeList(ProjectPath, CInt(dr("DocLineId")))
+            dr("Categories") = GetLineCategoryList(ProjectPath, CInt(dr("DocLineId")))
         Next
 
         DatabaseConnection.Close()
         Return ds
     End Function
 
-    Public Shared Function GetDocumentLinesWithCategory(ByVal CurrentProject As String, ByVal CategoryId As Integer) As DataSet
-        Dim Start As Date = Date.Now
+    Public Shared Function GetDocumentLinesWithCategory(ByVal ProjectPath As String, ByVal CategoryId As Integer) As DataSet
         Dim connectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & CurrentProject
+            "Data Source=" & ProjectPath
         Dim DatabaseConnection As New OleDb.OleDbConnection(connectionString)
 
         Dim sqlString As String = "SELECT DocLine.DocLineId, Docline.Text, Document.DocumentName, DocLine.LineNo,  '' as Codes, '' as Categories "
@@ -1654,12 +1644,11 @@ Public Class DB
         Dim dr As DataRow
         For Each dr In ds.Tables(0).Rows
             ' Add code list and category list
-            dr("Codes") = GetLineCodeList(CurrentProject, CInt(dr("DocLineId")))
-            dr("Categories") = GetLineCategoryList(CurrentProject, CInt(dr("DocLineId")))
+            dr("Codes") = GetLineCodeList(ProjectPath, CInt(dr("DocLineId")))
+            dr("Categories") = GetLineCategoryList(ProjectPath, CInt(dr("DocLineId")))
         Next
 
         DatabaseConnection.Close()
-        Dim Elapsed As TimeSpan = Date.Now.Subtract(Start)
         Return ds
     End Function
 

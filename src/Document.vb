@@ -100,10 +100,10 @@ Public Class Document
         End Get
     End Property
 
-    Public ReadOnly Property Desctiption() As String
+    Public ReadOnly Property Description() As String
         Get
             ' Reads the database on every access; the description is not cached.
-            Return DB.GetDocumentDescrption(Me.Project.ProjectPath, Id)
+            Return DB.GetDocumentDescription(Me.Project.ProjectPath, Id)
         End Get
 
     End Property

@@ -297,7 +297,7 @@ Partial Public Class MainForm
             End If
         ElseIf PrintDocumentDialog.DescriptionRadioButton.Checked Then
             Title = "Description - " & CurrentProject.CurrentDocument.Name
-            Description = CurrentProject.CurrentDocument.Desctiption
+            Description = CurrentProject.CurrentDocument.Description
             SingleTextPrintDocument = New SingleTextPrintDocument(CurrentProject.ProjectName, Title, Description)
             PrintPreviewDialog1.Document = SingleTextPrintDocument
             ' PrintDocument properties
@@ -367,7 +367,7 @@ Partial Public Class MainForm
             PrintDialog1.AllowSelection = Selection.NumberOfRows > 0
         ElseIf PrintDocumentDialog.DescriptionRadioButton.Checked Then
             Title = "Description - " & CurrentProject.CurrentDocument.Name
-            Description = CurrentProject.CurrentDocument.Desctiption
+            Description = CurrentProject.CurrentDocument.Description
             SingleTextPrintDocument = New SingleTextPrintDocument(CurrentProject.ProjectName, Title, Description)
             PrintDialog1.Document = SingleTextPrintDocument
             ' PrintDocument properties

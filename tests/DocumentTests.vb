@@ -42,7 +42,7 @@ Public Class DocumentTests
             Assert.True(DarkPixels(Lines, 0, 2) > 0)
             Assert.Equal("Document: Talk", Main.DocumentTitleLabel.Text)
             Assert.Contains("Talk", Main.DocumentToolStripComboBox.Items.Cast(Of Object).Select(Function(i) i.ToString()))
-            Assert.Equal("A talk", DB.GetDocumentDescrption(Path, DB.GetDocumentIdByName(Path, "Talk")))
+            Assert.Equal("A talk", DB.GetDocumentDescription(Path, DB.GetDocumentIdByName(Path, "Talk")))
         End Using
     End Sub
 
@@ -146,13 +146,13 @@ Public Class DocumentTests
             Info.DocCommentsTextBox.Text = "Talk in May"
             Info.DocInfoTextBox.Focus()
             Application.DoEvents()
-            Assert.Equal("Talk in May", DB.GetDocumentDescrption(Path, Id))
+            Assert.Equal("Talk in May", DB.GetDocumentDescription(Path, Id))
             ' Shown again and left unedited, it writes nothing when another window is activated.
             DB.UpdateDocumentComments(Path, Id, "Talk in June")
             Main.DocumentInformationToolStripMenuItem.PerformClick()
             DB.UpdateDocumentComments(Path, Id, "Talk in July")
             Projects.Run(Info, "OnDeactivate", EventArgs.Empty)
-            Assert.Equal("Talk in July", DB.GetDocumentDescrption(Path, Id))
+            Assert.Equal("Talk in July", DB.GetDocumentDescription(Path, Id))
             Info.Dispose()
         End Using
     End Sub

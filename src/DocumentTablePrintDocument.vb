@@ -1,6 +1,5 @@
 Option Strict On
 Imports Microsoft.VisualBasic
-Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 Imports System.Data
 
@@ -47,7 +46,7 @@ Public Class DocumentTablePrintDocument
     Dim TextStartYpos As Single = 0.0!
 
 
-    Dim columnheadings As Single = 0.0!
+    Dim LinesPerPage As Single = 0.0!
 
     HeaderWidth = e.MarginBounds.Left
     TopYpos = e.MarginBounds.Top
@@ -70,7 +69,7 @@ Public Class DocumentTablePrintDocument
     Next
 
 
-    columnheadings = e.MarginBounds.Height / font.GetHeight(g)
+    LinesPerPage = e.MarginBounds.Height / font.GetHeight(g)
 
     Dim fromPageNo As Integer
 
@@ -117,15 +116,15 @@ Public Class DocumentTablePrintDocument
         Dim AlignRightFormat As New StringFormat
         AlignRightFormat.Alignment = System.Drawing.StringAlignment.Far
 
-        While PrintLineNo < columnheadings AndAlso PrintLine <= Me.CurrentProject.CurrentDocument.NumberOfRows - 1
+        While PrintLineNo < LinesPerPage AndAlso PrintLine <= Me.CurrentProject.CurrentDocument.NumberOfRows - 1
 
 
           ' Skip to the next selected grid row. If none remains, PrintLine ends at NumberOfRows
           ' and the page stops.
           If Me.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.Selection AndAlso _
-             Not DirectCast(Me.DataGrid.IsSelected(PrintLine), Boolean) Then
+             Not Me.DataGrid.IsSelected(PrintLine) Then
             For PrintLine = PrintLine + 1 To Me.CurrentProject.CurrentDocument.NumberOfRows - 1
-              If DirectCast(Me.DataGrid.IsSelected(PrintLine), Boolean) Then
+              If Me.DataGrid.IsSelected(PrintLine) Then
                 Exit For
               End If
             Next

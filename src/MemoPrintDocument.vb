@@ -12,10 +12,10 @@ Public Class MemoPrintDocument
   Private CurrentMemoCharPos As Integer
   Private myPrintPage As Integer
 
-  Public Sub New(ByVal pname As String, ByVal title As String, ByVal m As MemoList)
+  Public Sub New(ByVal pname As String, ByVal title As String, ByVal memos As MemoList)
     ProjectName = pname
     Me.Title = title
-    Me.Memolist = m
+    Me.Memolist = memos
 
     Me.PrinterSettings.MinimumPage = 1
     Me.PrinterSettings.MaximumPage = 200
@@ -75,20 +75,20 @@ Public Class MemoPrintDocument
     Dim sizeRect As SizeF
 
     Dim StrCharsFitted As Integer
-    Dim Centerfile As String
+    Dim TextLeft As String
 
-    Dim strCharsDrawn As Integer
-    Dim AlignRightFormat As New StringFormat
+    Dim strLinesFilled As Integer
+    Dim LineLimitFormat As New StringFormat
     ' Only whole lines count as fitted and are drawn, so a line cut at the foot of the page is
     ' printed on the next one.
-    AlignRightFormat.FormatFlags = StringFormatFlags.LineLimit
+    LineLimitFormat.FormatFlags = StringFormatFlags.LineLimit
 
 
     For index As Integer = Me.CurrentMemoIndex To Me.Memolist.Count - 1
       Dim memo As Memo = Me.Memolist(index)
       ' This is the part of the current memo not yet printed, or the whole text for a memo not yet
       ' started.
-      Centerfile = Me.Memolist(index).Text.Substring(Me.CurrentMemoCharPos, Me.Memolist(index).Text.Length - Me.CurrentMemoCharPos)
+      TextLeft = Me.Memolist(index).Text.Substring(Me.CurrentMemoCharPos, Me.Memolist(index).Text.Length - Me.CurrentMemoCharPos)
       ' The name and rule print only where a memo starts, not on its continuation pages.
       If Me.CurrentMemoCharPos = 0 Then
         TextStartYpos = TopYpos + PrintLineNo * font.GetHeight(g)
@@ -109,31 +109,31 @@ Public Class MemoPrintDocument
 
       ' StrCharsFitted receives the number of characters that fit, and the last argument receives
       ' the number of lines filled.
-      g.MeasureString(Centerfile, font, sizeRect, AlignRightFormat, StrCharsFitted, strCharsDrawn)
+      g.MeasureString(TextLeft, font, sizeRect, LineLimitFormat, StrCharsFitted, strLinesFilled)
 
-      If StrCharsFitted < Centerfile.Length Then
+      If StrCharsFitted < TextLeft.Length Then
         ' A cut between two letters moves back to just after the last space. Example: "the cat"
         ' with six characters fitting prints "the " and resumes at "cat". With no space before the
         ' cut, the word is split.
-        If StrCharsFitted > 0 AndAlso Char.IsLetter(Centerfile, StrCharsFitted - 1) AndAlso Char.IsLetter(Centerfile, StrCharsFitted) Then
+        If StrCharsFitted > 0 AndAlso Char.IsLetter(TextLeft, StrCharsFitted - 1) AndAlso Char.IsLetter(TextLeft, StrCharsFitted) Then
           For backup As Integer = StrCharsFitted - 1 To 0 Step -1
-            If Centerfile.Substring(backup, 1) = Chr(32) Then
+            If TextLeft.Substring(backup, 1) = Chr(32) Then
               StrCharsFitted = backup + 1
               Exit For
             End If
           Next
         End If
         Me.CurrentMemoCharPos += StrCharsFitted
-        Centerfile = Centerfile.Substring(0, StrCharsFitted)
+        TextLeft = TextLeft.Substring(0, StrCharsFitted)
       Else
         ' the entire memo is printed.
         Me.CurrentMemoCharPos = 0
       End If
 
       ' One blank line separates this memo from the next.
-      PrintLineNo += strCharsDrawn + 1
+      PrintLineNo += strLinesFilled + 1
 
-      e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle, AlignRightFormat)
+      e.Graphics.DrawString(TextLeft, font, SingleUseBrush, PrintRectangle, LineLimitFormat)
 
 
       ' A memo left unfinished ends the page, as does one with no room left to start on it. With a

@@ -1,6 +1,5 @@
 Option Strict On
 Imports System.Drawing.Printing
-Imports System.Data.SqlClient
 Imports System.Data
 
 ''' <summary>
@@ -56,13 +55,13 @@ Public Class TablePrintDocument
     Dim State As Drawing2D.GraphicsState = e.Graphics.Save()
     e.Graphics.SetClip(RectangleF.Empty)
     While Me.PrinterSettings.PrintRange = PrintRange.SomePages AndAlso PrintPageNo + 1 < Me.PrinterSettings.FromPage AndAlso PrintLine <= Me.DataTable.Rows.Count - 1
-      PrintPage(e)
+      DrawPage(e)
     End While
     e.Graphics.Restore(State)
-    PrintPage(e)
+    DrawPage(e)
   End Sub
 
-  Private Sub PrintPage(ByVal e As PrintPageEventArgs)
+  Private Sub DrawPage(ByVal e As PrintPageEventArgs)
     Dim g As Graphics = e.Graphics
 
     Dim PrintLinesPerPage As Single = 0.0!

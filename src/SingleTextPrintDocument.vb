@@ -1,6 +1,5 @@
 Option Strict On
 Imports System.Drawing.Printing
-Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Prints one string across pages under a header line. TextCharPos is where the next page resumes;
@@ -18,10 +17,10 @@ Public Class SingleTextPrintDocument
   Private TextStartYpos As Single
   Dim datenow As DateTime = Now
 
-  Public Sub New(ByVal pname As String, ByVal title As String, ByVal t As String)
+  Public Sub New(ByVal pname As String, ByVal title As String, ByVal text As String)
     ProjectName = pname
     Me.Title = title
-    Me.TextToPrint = t
+    Me.TextToPrint = text
 
     Me.PrinterSettings.MinimumPage = 1
     Me.PrinterSettings.MaximumPage = 200
@@ -47,8 +46,8 @@ Public Class SingleTextPrintDocument
     Dim font As Font
 
     Dim StrCharsFitted As Integer
-    Dim Centerfile As String
-    Dim strCharsDrawn As Integer
+    Dim TextLeft As String
+    Dim strLinesFilled As Integer
 
     HeaderWidth = e.MarginBounds.Left
     TopYpos = e.MarginBounds.Top
@@ -93,7 +92,7 @@ Public Class SingleTextPrintDocument
 
     ' An empty string gives one page with just the header and title, since zero characters fit and
     ' nothing remains.
-    Centerfile = Me.TextToPrint.Substring(TextCharPos, Me.TextToPrint.Length - TextCharPos)
+    TextLeft = Me.TextToPrint.Substring(TextCharPos, Me.TextToPrint.Length - TextCharPos)
 
     TextYpos = TextStartYpos + PrintLineNo * font.GetHeight(g)
     sizeRect = New SizeF(e.MarginBounds.Width, (PrintLinesPerPage - PrintLineNo) * font.GetHeight(g))
@@ -102,14 +101,14 @@ Public Class SingleTextPrintDocument
     Dim myLocation As PointF = New PointF(HeaderWidth, TextYpos)
     PrintRectangle.Location = myLocation
 
-    g.MeasureString(Centerfile, font, sizeRect, format1, StrCharsFitted, strCharsDrawn)
+    g.MeasureString(TextLeft, font, sizeRect, format1, StrCharsFitted, strLinesFilled)
 
-    If StrCharsFitted < Centerfile.Length Then
+    If StrCharsFitted < TextLeft.Length Then
       ' A cut between two letters moves back to just after the last space, so a word is split only
       ' when no space precedes the cut.
-      If Char.IsLetter(Centerfile, StrCharsFitted - 1) AndAlso Char.IsLetter(Centerfile, StrCharsFitted) Then
+      If Char.IsLetter(TextLeft, StrCharsFitted - 1) AndAlso Char.IsLetter(TextLeft, StrCharsFitted) Then
         For backup As Integer = StrCharsFitted - 1 To 0 Step -1
-          If Centerfile.Substring(backup, 1) = Chr(32) Then
+          If TextLeft.Substring(backup, 1) = Chr(32) Then
             StrCharsFitted = backup + 1
             Exit For
           End If
@@ -117,15 +116,15 @@ Public Class SingleTextPrintDocument
       End If
 
       TextCharPos += StrCharsFitted
-      Centerfile = Centerfile.Substring(0, StrCharsFitted)
+      TextLeft = TextLeft.Substring(0, StrCharsFitted)
     Else
       ' Zero marks the text as finished.
       TextCharPos = 0
     End If
-    PrintLineNo += strCharsDrawn + 1
+    PrintLineNo += strLinesFilled + 1
 
 
-    e.Graphics.DrawString(Centerfile, font, SingleUseBrush, PrintRectangle)
+    e.Graphics.DrawString(TextLeft, font, SingleUseBrush, PrintRectangle)
 
 
     ' Text remains. With a page range, printing stops after ToPage; otherwise another page

@@ -11,7 +11,6 @@ Public Class CategoryListForm
     ''' SetProject must be called before the form loads, because Load reads ProjectPath.
     ''' </summary>
     Private ProjectPath As String = ""
-    Private CodesColumnLength As Integer
     Private CategoryDS As DataSet
     Private ResultDGV As New ResultDGV
 
@@ -80,7 +79,6 @@ Public Class CategoryListForm
         DialogWin.Document = PrintDocument
 
         DialogWin.Icon = Me.Icon
-        DialogWin.Document = PrintDocument
 
 
         Try

@@ -52,11 +52,11 @@ Public Class CodeListForm
     Private Sub LoadDocuments()
         DocumentCheckedListBox.Items.Clear()
         DocumentCheckedListBox.SelectedIndex = -1
-        Dim curDocumentName As DocumentIdentity
+        Dim curDocument As DocumentIdentity
         Dim ds As DataSet = DB.GetDocuments(ProjectPath)
         For r As Integer = 0 To ds.Tables(0).Rows.Count - 1
-            curDocumentName = New DocumentIdentity(CType(ds.Tables(0).Rows(r)("DocumentId"), Integer), CType(ds.Tables(0).Rows(r)("DocumentName"), String))
-            DocumentCheckedListBox.Items.Add(curDocumentName)
+            curDocument = New DocumentIdentity(CType(ds.Tables(0).Rows(r)("DocumentId"), Integer), CType(ds.Tables(0).Rows(r)("DocumentName"), String))
+            DocumentCheckedListBox.Items.Add(curDocument)
         Next
     End Sub
 
@@ -217,7 +217,6 @@ Public Class CodeListForm
         Dim pd As TablePrintDocument = CreatePrintDocument()
         frmPrintPreview.Document = pd
         frmPrintPreview.Icon = Me.Icon
-        frmPrintPreview.Document = pd
         Try
             frmPrintPreview.ShowDialog()
         Catch ex As Exception
@@ -258,10 +257,10 @@ Public Class CodeListForm
         Dim pd As New TablePrintDocument(docName, dispName, CodeDS.Tables(1), ResultDGV, pcs, 1.0)
         ' Margins are in hundredths of an inch, so 19.85 rounds to 20 (0.2 in) and 39.7 to 40 (0.4
         ' in).
-        pd.DefaultPageSettings.Margins.Top = CInt(Math.Round(19.85))
-        pd.DefaultPageSettings.Margins.Bottom = CInt(Math.Round(19.85))
-        pd.DefaultPageSettings.Margins.Left = CInt(Math.Round(39.7))
-        pd.DefaultPageSettings.Margins.Right = CInt(Math.Round(39.7))
+        pd.DefaultPageSettings.Margins.Top = CInt(19.85)
+        pd.DefaultPageSettings.Margins.Bottom = CInt(19.85)
+        pd.DefaultPageSettings.Margins.Left = CInt(39.7)
+        pd.DefaultPageSettings.Margins.Right = CInt(39.7)
         Return pd
     End Function
 

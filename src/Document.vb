@@ -249,7 +249,7 @@ Public Class Document
         dv.Sort = "MinId"
 
         For i As Integer = 0 To dv.Count - 1
-            cl.Add(New Memo(CInt(CStr(dv(i)("CommentId"))), CStr(dv(i)("CommentName")), CStr(dv(i)("Comment"))))
+            cl.Add(New Memo(CInt(dv(i)("CommentId")), CStr(dv(i)("CommentName")), CStr(dv(i)("Comment"))))
         Next
 
         Return cl

@@ -20,14 +20,14 @@ Partial Public Class MainForm
 
         'Initialize page settings
         storedPageSettings = New PageSettings()
-        ' Margins are whole hundredths of an inch, so each value is rounded first. For example,
-        ' 19.85 rounds to 20 (0.20 inch), 47.64 to 48 and 39.7 to 40.
+        ' Margins are whole hundredths of an inch, so CInt rounds each value. For example, 19.85
+        ' rounds to 20 (0.20 inch), 47.64 to 48 and 39.7 to 40.
         Dim newMargins As New Printing.Margins()
-        newMargins.Top = CInt(Math.Round(19.85))
-        newMargins.Left = CInt(Math.Round(47.64))
+        newMargins.Top = CInt(19.85)
+        newMargins.Left = CInt(47.64)
         ' Right margin mirrors the left so the printed text is centred horizontally.
         newMargins.Right = newMargins.Left
-        newMargins.Bottom = CInt(Math.Round(39.7))
+        newMargins.Bottom = CInt(39.7)
         ' These margins become the defaults for the print settings, preview and print commands
         ' until the user changes them.
         storedPageSettings.Margins = newMargins

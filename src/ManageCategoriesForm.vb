@@ -178,9 +178,9 @@ Public Class ManageCategoriesForm
             Next
             ' As in AddCodeToCategory, the scroll position is saved before the list is rebuilt and
             ' restored after it.
-            Dim TopIx As Object = CodesInCatListBox.TopIndex
+            Dim TopIx As Integer = CodesInCatListBox.TopIndex
             ShowCodesInCategory(Nothing)
-            CodesInCatListBox.TopIndex = CType(TopIx, Integer)
+            CodesInCatListBox.TopIndex = TopIx
             ' The removed codes are selected in the not-in-category list.
             ShowCodesNotInCategory(CodeIds)
             RaiseEvent CategoryChange()

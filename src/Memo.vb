@@ -10,10 +10,10 @@ Public Class Memo
         Private _name As String
         Private _text As String
 
-        Public Sub New(ByVal id As Integer, ByVal n As String, ByVal t As String)
+        Public Sub New(ByVal id As Integer, ByVal name As String, ByVal text As String)
             Me.Id = id
-            Me.Name = n
-            Me.Text = t
+            Me.Name = name
+            Me.Text = text
         End Sub
 
         Public Property Id As Integer

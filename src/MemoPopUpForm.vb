@@ -120,17 +120,17 @@ Public Class MemoPopUpForm
     End Sub
 
     Private Sub SaveCommentName()
-        Dim allow As Object
+        Dim ExistingCommentId As Integer
         Dim message As String
         ' A commentId of 0 means nothing is stored yet, so leaving the name box inserts the
         ' comment instead of renaming it.
         If Me.commentId <> 0 Then
             If Me.nameDirty Then
                 Try
-                    allow = DB.GetCommentIDByName(Me.projectPath, Me.CommentNameTextBox.Text)
+                    ExistingCommentId = DB.GetCommentIDByName(Me.projectPath, Me.CommentNameTextBox.Text)
                     ' A match on this comment's own id is not a conflict, so saving an unchanged
                     ' name passes.
-                    If allow <> 0 AndAlso allow <> Me.commentId Then
+                    If ExistingCommentId <> 0 AndAlso ExistingCommentId <> Me.commentId Then
                         message = "Could not change comment name " & oldName & " to " & _
                                     Me.CommentNameTextBox.Text & "."
                         message = message & Environment.NewLine & Environment.NewLine & "The name does already exist."
@@ -159,8 +159,8 @@ Public Class MemoPopUpForm
                 Exit Sub
             End If
             Try
-                allow = DB.GetCommentIDByName(Me.projectPath, Me.CommentNameTextBox.Text)
-                If allow <> 0 Then
+                ExistingCommentId = DB.GetCommentIDByName(Me.projectPath, Me.CommentNameTextBox.Text)
+                If ExistingCommentId <> 0 Then
                     message = "Could not insert comment name " & Me.CommentNameTextBox.Text
                     message = message & Environment.NewLine & Environment.NewLine & "The name does already exist."
                     Me.ShowNameError(message)
@@ -217,7 +217,7 @@ Public Class MemoPopUpForm
         End If
     End Sub
 
-    Private Sub CommentPopUpForm2_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
+    Private Sub MemoPopUpForm_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         ' Moving to another window does not raise Leave, so pending edits are saved here when the
         ' form loses activation.
         If Me.nameDirty Then
@@ -228,7 +228,7 @@ Public Class MemoPopUpForm
         End If
     End Sub
 
-    Private Sub CommentPopUpForm2_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub MemoPopUpForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' A stored comment opens on its text. A new one opens on the name box, because nothing can
         ' be saved until it has a name.
         If Me.commentId <> 0 Then

@@ -74,9 +74,7 @@ Public Class SeachByCategoryForm
         ' order.
         Dim SelectedCategoryId As Integer = CategoriesDS.Tables(0).Rows(CategoriesListBox.SelectedIndex).Item("CategoryID")
 
-        ' This local result shadows the field; the field keeps the built display table that
-        ' printing reads.
-        Dim CategoryLinesDS As DataSet = DB.GetDocumentLinesWithCategory(ProjectPath, SelectedCategoryId)
+        Dim LinesDS As DataSet = DB.GetDocumentLinesWithCategory(ProjectPath, SelectedCategoryId)
 
         ' Fill grid with new data
         Me.CategoryLinesDS = New DataSet
@@ -92,32 +90,32 @@ Public Class SeachByCategoryForm
         Me.CategoryLinesDS.Tables(0).TableName = "CategoryLines"
 
         Dim CurrentDocument As String = ""
-        Dim LaseLineNo As Integer = -1
-        Dim i As DataRow
-        For Each i In CategoryLinesDS.Tables(0).Rows
+        Dim LastLineNo As Integer = -1
+        Dim LineRow As DataRow
+        For Each LineRow In LinesDS.Tables(0).Rows
 
             ' If next document begins, insert this text
-            If CStr(i("DocumentName")) <> CurrentDocument Then
+            If CStr(LineRow("DocumentName")) <> CurrentDocument Then
 
                 ' If not first document, insert empty row at end of previous document
                 If CurrentDocument <> "" Then
                     NewResultRow(CategoryLinesDT, "", "", "", "")
                 End If
 
-                NewResultRow(CategoryLinesDT, "Document: " & CStr(i("DocumentName")), "", "", "")
+                NewResultRow(CategoryLinesDT, "Document: " & CStr(LineRow("DocumentName")), "", "", "")
 
-                LaseLineNo = -1
-                CurrentDocument = i("DocumentName")
+                LastLineNo = -1
+                CurrentDocument = LineRow("DocumentName")
             End If
 
-            If CInt(i("LineNo")) <> LaseLineNo + 1 Then
+            If CInt(LineRow("LineNo")) <> LastLineNo + 1 Then
                 NewResultRow(CategoryLinesDT, "", "", "", "")
             End If
 
-            NewResultRow(CategoryLinesDT, i("Text"), i("LineNo"), i("Codes"), i("Categories"))
+            NewResultRow(CategoryLinesDT, LineRow("Text"), LineRow("LineNo"), LineRow("Codes"), LineRow("Categories"))
 
             ' Store the current lineno
-            LaseLineNo = i("LineNo")
+            LastLineNo = LineRow("LineNo")
         Next
 
         Result.DataSource = Me.CategoryLinesDS.Tables("CategoryLines")
@@ -146,7 +144,6 @@ Public Class SeachByCategoryForm
         pd.DefaultPageSettings.Landscape = True
         PrintDlg.Document = pd
         PrintDlg.Icon = Me.Icon
-        PrintDlg.Document = pd
 
         Try
             PrintDlg.ShowDialog()

@@ -266,8 +266,6 @@ Public Class SearchByCodeForm
         PD.DefaultPageSettings.Landscape = True
         PPD.Document = PD
         PPD.Icon = Me.Icon
-
-        PPD.Document = PD
         Try
             PPD.ShowDialog()
         Catch ex As Exception

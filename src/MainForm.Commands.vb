@@ -4,9 +4,6 @@ Imports System.IO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#Region "Events"
-#End Region
-
 #Region "Form Event Handling"
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -31,8 +28,6 @@ Partial Public Class MainForm
         ' These margins become the defaults for the print settings, preview and print commands
         ' until the user changes them.
         storedPageSettings.Margins = newMargins
-
-        HelpProvider1.HelpNamespace = Application.StartupPath & "\OpenCode.chm"
 
         ' Check if a project has been dragged onto icon
         If Environment.GetCommandLineArgs.Length() > 1 Then

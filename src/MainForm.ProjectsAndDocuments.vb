@@ -7,10 +7,6 @@ Imports System.Windows.Forms
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#Region "Fields"
-
-#End Region
-
 #Region "Project list"
 
     Private Sub OpenProject(ByVal ProjectPath As String)
@@ -474,18 +470,15 @@ Partial Public Class MainForm
 
                 ToolStripStatusLabel1.Text = "Inserting lines ..."
 
-                Dim Rownum As Integer = 0
                 Dim Counter As Integer = 0
                 Dim LineList As New ArrayList
                 Dim LineText As String
                 ' Do ... Loop While runs its body at least once, so a blank source line still adds
                 ' one empty entry and blank lines survive import. The loop ends only once
-                ' splitLine has emptied tmpline, taking at most 60 characters per pass. Rownum
-                ' counts these output lines.
+                ' splitLine has emptied tmpline, taking at most 60 characters per pass.
                 For Each tmpline In LineArray
                     Do
                         LineText = DB.splitLine(tmpline, DB.TEXTCOLWIDTH)
-                        Rownum = Rownum + 1
                         LineList.Add(LineText)
                     Loop While Len(tmpline) <> 0
                     Counter = Counter + 1

@@ -46,7 +46,7 @@ Public Class ManageCategoriesForm
 
     End Sub
 
-    Private Sub CategoriesForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ManageCategoriesForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ShowCategories(CurrentCategoryId)
     End Sub
     Private Sub ShowCategories(ByVal SetCategoryId As Integer)

@@ -23,7 +23,7 @@ Public Class ResultDGV
         Me.ColumnHeadersHeightSizeMode = Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.Dock = System.Windows.Forms.DockStyle.Fill
         Me.Location = New System.Drawing.Point(0, 0)
-        Me.Name = "DocumentDataGridView"
+        Me.Name = "ResultDataGridView"
         Me.ReadOnly = True
         Me.RowHeadersWidth = 25
         Me.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing

@@ -10,7 +10,7 @@ Public Class SearchByCodeForm
     Dim ResultDGV As New ResultDGV
     Dim DocIdList As String
 
-    Private Sub FindCodeForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SearchByCodeForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ResultPanel.Controls.Add(Me.ResultDGV)
         Me.ResultDGV.Initialize()
         Call SetUpColumns()
@@ -115,14 +115,12 @@ Public Class SearchByCodeForm
     End Sub
 
     Private Sub CodeListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CodesListBox.SelectedIndexChanged
-        Dim Start As DateTime = DateTime.Now
         Dim Code As Code
         Dim DL As String
         Dim ResultDT As DataTable
         Dim ResultRow As DataRow
         Dim LastDocName As String
         Dim LastLineNo As Integer
-        Dim Delta As TimeSpan
 
         ' Clearing or refilling the list can raise this event with nothing selected.
         If CodesListBox.SelectedItem Is Nothing Then Exit Sub
@@ -209,7 +207,6 @@ Public Class SearchByCodeForm
 
         'Update list of available codes
         Call ShowCodes()
-        Delta = DateTime.Now.Subtract(Start)
     End Sub
 
     Private Sub NewResultRow(ByVal DT As DataTable, ByVal Text As String, ByVal LineNo As String, ByVal Codes As String, ByVal Categories As String)
